@@ -1,0 +1,4 @@
+Partial Class FrmAiSort
+    Inherits System.Windows.Forms.Form
+
+End Class
