@@ -19,14 +19,14 @@ Partial Public Class FrmAiSort
             End
         End If
 
-        FSX_CFG = GetRegSettings("Aisort", "Folders", "FsxCfg")
+        FSX_CFG = GetRegSettings("Aisort", "Folders", "FsXCfg")
         FSX_TRAFFIC_FOLDER = GetRegSettings("AiSort", "Folders", "WorkingFolder")
         FSX_FOLDER = GetRegSettings("AiSort", "Folders", "FsXFolder")
         SDK_FOLDER = GetRegSettings("Aisort", "Folders", "SDKFolder")
         AI_FOLDER = GetRegSettings("Aisort", "Folders", "AiBglFolder")
         ' Each missing item only sets the flag and loading carries on, so one combined warning is
         ' shown at the end. Under Option Compare Text, "no" matches in any letter case.
-        If ReportFileStatus(FSX_FOLDER & "\Fsx.exe") = "no" Then FOLDERS_MISING = True
+        If ReportFileStatus(FSX_FOLDER & "\fsx.exe") = "no" Then FOLDERS_MISING = True
         If ReportFolderStatus(SDK_FOLDER) = "no" Then FOLDERS_MISING = True
         If ReportFolderStatus(FSX_TRAFFIC_FOLDER) = "no" Then FOLDERS_MISING = True
         If ReportFileStatus(FSX_TRAFFIC_FOLDER & "\TrafficDatabaseBuilder.exe") = "no" Then FOLDERS_MISING = True
@@ -59,7 +59,7 @@ Partial Public Class FrmAiSort
         Me.Refresh()
         Me.Cursor = Cursors.WaitCursor
         'Reads the airports
-        FSXAIR_PORTS_LIST = "Airportlist.txt"
+        FSXAIR_PORTS_LIST = "AirportList.txt"
         If ReportFileStatus(FSX_TRAFFIC_FOLDER & "\AirportList.txt") = "yes" Then LoadAirPortTxt(False)
         Me.Cursor = Cursors.Default
         AUTO_SCHED = "no"

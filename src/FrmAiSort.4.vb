@@ -360,7 +360,7 @@ Skip:
 
         ' A missing TDBB.Log is reported as a failed compile.
         If ReportFileStatus(STATS_DIR & "\TDBB.Log") <> "yes" Then GoTo COMPILE_FAILED
-        FileOpen(1, STATS_DIR & "\TDBB.LOG", OpenMode.Input)
+        FileOpen(1, STATS_DIR & "\TDBB.Log", OpenMode.Input)
         ReDim ErrFilter(0)
 
         ' Slot 0 is an empty placeholder, so entries run from 1 to TCE and TCE is their count.

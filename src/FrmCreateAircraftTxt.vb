@@ -38,7 +38,7 @@ Partial Public Class FrmCreateAircraftTxt
             LstAircraft.Columns.Add("Type", 120, HorizontalAlignment.Left)
             LstAircraft.Columns.Add("Airline", 300, HorizontalAlignment.Left)
             ' Width-0 columns keep the rest of the 22 fields per row hidden. The column order here
-            ' gives the SubItems indices used throughout and the field order in AisortAc.dat.
+            ' gives the SubItems indices used throughout and the field order in AiSortAc.dat.
             LstAircraft.Columns.Add("Cruise", 0, HorizontalAlignment.Center)
             LstAircraft.Columns.Add("MinAlt", 0, HorizontalAlignment.Center)
             LstAircraft.Columns.Add("EngineType", 0, HorizontalAlignment.Center)
@@ -64,7 +64,12 @@ Partial Public Class FrmCreateAircraftTxt
             LstAircraft.HideSelection = False
             LstAircraft.MultiSelect = False
             Application.DoEvents()
-            MnuCreateAircraftTxt.PerformClick()
+            ' A saved AiSortAc.dat is shown as it was saved; without one the cfg files are scanned.
+            If ReportFileStatus(HOME_DIR & "\AiSortAc.dat") = "yes" Then
+                LoadAiSortAc_Dat()
+            Else
+                MnuCreateAircraftTxt.PerformClick()
+            End If
 
 
         End If
@@ -257,7 +262,7 @@ Partial Public Class FrmCreateAircraftTxt
     End Sub
 
     Private Sub ButCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButCancel.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub ButSaveToCfg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButSaveToCfg.Click
@@ -346,7 +351,7 @@ Partial Public Class FrmCreateAircraftTxt
         AcceptButton = ButSave
     End Sub
 
-    Private Sub ButSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButSave.Click
+    Private Sub ButSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButSave.Click, SaveAsToolStripMenuItem.Click
         Dim K As Integer
         Dim J As Integer
         Dim I As Integer
@@ -355,7 +360,7 @@ Partial Public Class FrmCreateAircraftTxt
         K = LstAircraft.Items.Count - 1
         ' Each row is written as 22 comma-joined fields with no quoting or header, the same layout
         ' LoadAiSortAc_Dat splits on commas.
-        FileOpen(2, HOME_DIR & "/AisortAc.dat", OpenMode.Output)
+        FileOpen(2, HOME_DIR & "/AiSortAc.dat", OpenMode.Output)
         For J = 0 To K
             StrL = ""
             For I = 0 To 21
@@ -373,7 +378,7 @@ Partial Public Class FrmCreateAircraftTxt
         End If
 
         FrmAiSort.RefreshAircraft()
-        Hide()
+        Close()
     End Sub
 
     Private Sub LoadAiSortAc_Dat()

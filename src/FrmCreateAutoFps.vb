@@ -402,7 +402,7 @@ j:
         EDIT_MODE = "Compile" ' Just pass the edit mode to trip the correct error message
         'Make simple Calls to ReportFile Status for each file required for a trafiffic deatabase builder call
         If ReportFileStatus(ModAiSort.FSX_TRAFFIC_FOLDER & "\" & FSX_AIRPLANES_FILE_NAME) = "No" Then NoFiles = True
-        If ReportFileStatus(ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "Autoaps.txt") = "No" Then NoFiles = True
+        If ReportFileStatus(ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "AutoAps.txt") = "No" Then NoFiles = True
         ' Option Compare Text makes "no" and "No" compare equal, so all three checks behave the
         ' same.
         If ReportFileStatus(ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "countries_regions.csv") = "no" Then NoFiles = True

@@ -13,7 +13,9 @@ Public Class FrmFindFolders
     Dim c4 As Boolean
     Dim c5 As Boolean
     Dim ApNAMES() As String
-    Private Sub FrmFindFolders_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ' Runs once the dialog is on screen: a modal dialog is not shown until Load returns, so the
+    ' wait below would keep it hidden.
+    Private Sub FrmFindFolders_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         CARRY_ON = False
         ButOk.Enabled = False
@@ -26,7 +28,7 @@ Public Class FrmFindFolders
         Top = position_form_to_center_of_parent
 
         ' The form is shown before the text boxes are filled so their TextChanged checks run
-        ' against a visible form while this loop keeps Load busy.
+        ' against a visible form while this loop keeps the handler busy.
         Show()
         ' Assigning a value equal to the current text raises no TextChanged, so an empty stored
         ' path leaves its flag False until the user picks one.
@@ -69,7 +71,7 @@ Public Class FrmFindFolders
         End If
 
         LblFindFolders.Text = "Please Check that these folders are correct"
-        ' Load does not return until every path checks out or Cancel is pressed. The TextChanged
+        ' The handler does not return until every path checks out or Cancel is pressed. The TextChanged
         ' handlers set CARRY_ON once all five flags are True, and Cancel sets it directly so the
         ' loop can end.
         Do

@@ -608,6 +608,15 @@ Module ModAiSort
                 GetFsxFrequency = "ONE_HOUR"
         End Select
     End Function
+
+    ''' <summary>
+    ''' Starts the program that a command line names and waits until it ends. The program is named
+    ''' without ".exe", which Windows adds and other systems do not, so it is added here.
+    ''' </summary>
+    Public Sub ExecCmd(ByVal CmdLine As String)
+        Dim Program As String = Split(CmdLine, " /")(0)
+        Shell("""" & Program & ".exe""" & Mid(CmdLine, Len(Program) + 1), AppWinStyle.NormalFocus, True)
+    End Sub
 #End Region
     ''' <summary>
     ''' Ellipsoid distance using an equatorial radius of 6378.14 km and flattening 1/298.257.
@@ -1087,7 +1096,7 @@ Module ModAiSort
 
     ''' <summary>
     ''' When Flagg is True, or AirportDatA.txt is missing, the list is rebuilt from AirportNames.txt
-    ''' and the simulator's Airportlist.txt, and AirportDatA.txt is written as a cache. Otherwise
+    ''' and the simulator's AirportList.txt, and AirportDatA.txt is written as a cache. Otherwise
     ''' the cache is read. NUM_AIRPORTS ends as the last index.
     ''' </summary>
     Public Sub LoadAirPortTxt(ByVal Flagg As Boolean)
@@ -1122,7 +1131,7 @@ Module ModAiSort
             oReader.Close()
             oReader.Dispose()
             Try
-                oReader1 = My.Computer.FileSystem.OpenTextFieldParser(FSX_TRAFFIC_FOLDER + "\Airportlist.txt")
+                oReader1 = My.Computer.FileSystem.OpenTextFieldParser(FSX_TRAFFIC_FOLDER + "\AirportList.txt")
                 oReader1.Delimiters = New String() {","}
                 While Not oReader1.EndOfData
                     currentRow = oReader1.ReadFields()
@@ -1491,7 +1500,7 @@ Module ModAiSort
 #End Region
 
     ''' <summary>
-    ''' Tries the HKLM setupPath, then the HKCU AppPath, each kept only if FsX.exe is there, then
+    ''' Tries the HKLM setupPath, then the HKCU AppPath, each kept only if fsx.exe is there, then
     ''' two default install folders. The last folder is returned without a check.
     ''' </summary>
     Public Function GetFsXFolder() As Object
@@ -1501,7 +1510,7 @@ Module ModAiSort
         If lPos > 0 AndAlso Mid(strPath, lPos) = "\" Then
             Mid(strPath, lPos, 1) = ""
         End If
-        If ReportFileStatus(strPath + "\FsX.exe") = "yes" Then
+        If ReportFileStatus(strPath + "\fsx.exe") = "yes" Then
             GetFsXFolder = strPath
         Else
             strPath = CStr(GetRegSettings("Microsoft", "\Microsoft Games\flight simulator\10.0", "AppPath"))
@@ -1509,11 +1518,11 @@ Module ModAiSort
             If lPos > 0 AndAlso Mid(strPath, lPos) = "\" Then
                 Mid(strPath, lPos, 1) = ""
             End If
-            If ReportFileStatus(strPath + "\FsX.exe") = "yes" Then
+            If ReportFileStatus(strPath + "\fsx.exe") = "yes" Then
                 GetFsXFolder = strPath
             Else
                 strPath = "C:\Program Files (x86)\Microsoft Games\Microsoft Flight Simulator X"
-                If ReportFileStatus(strPath + "\FsX.exe") = "yes" Then
+                If ReportFileStatus(strPath + "\fsx.exe") = "yes" Then
                     GetFsXFolder = strPath
                 Else
                     GetFsXFolder = "C:\Program Files\Microsoft Games\Microsoft Flight Simulator X"
