@@ -1,0 +1,60 @@
+''' <summary>Job 1 (start) and job 17 (About).</summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartReadsTheSavedFoldersAndFillsTheAircraftAndAirportLists()
+        Using S As New Session()
+            ' Every folder and file checks out, fsx.cfg's path among them, so no red note.
+            Assert.Equal(Path.Combine(Session.Sim, "fsx.cfg"), FSX_CFG)
+            Assert.Equal("", S.Form.LblNote.Text)
+            Assert.Equal(3, S.Form.CmbFsArcraft.Items.Count)
+            Assert.Contains("Boeing 737-800 Pacific Northwest , Pacific Northwest", S.Form.CmbFsArcraft.Items.Cast(Of String)())
+            Assert.Equal(4, NUM_AIRPORTS)
+            Assert.Equal("Seattle-Tacoma Intl", AIR_PORTS.First(Function(A) A.icao = "KSEA").AP_NAME)
+            Assert.Contains("KGEG", S.Form.CmbAcio.Items.Cast(Of String)())
+            Assert.True(File.Exists(Path.Combine(Session.Home, "AirportDatA.txt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASecondStartReadsTheAirportCache()
+        Using S As New Session()
+            S.Form.Dispose()
+            File.Delete(Path.Combine(S.Work, "AirportList.txt"))
+            File.WriteAllText(Path.Combine(S.Work, "AirportList.txt"), "")
+            S.Open()
+            Assert.Equal(4, NUM_AIRPORTS)
+            Assert.Equal({"CYVR", "KBOI", "KGEG", "KPDX", "KSEA"}, S.Form.CmbAcio.Items.Cast(Of String)().ToArray())
+            Assert.Equal("Vancouver Intl", S.Form.CmbAirportName.Items(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMissingFolderOrFileGivesTheRedNote()
+        Using S As New Session(Open:=False, AircraftData:=Nothing)
+            S.Open()
+            Assert.Equal(Color.Red, S.Form.LblNote.ForeColor)
+            Assert.StartsWith("Some of the Folders Or Files Are not Found", S.Form.LblNote.Text)
+            Assert.Equal(0, S.Form.CmbFsArcraft.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheAssemblyDetails()
+        ' The About box shows the details of the program that runs it: AiSort.exe carries them, and
+        ' here, where the test runner is that program, the box shows the runner's.
+        Dim Program As New ApplicationServices.AssemblyInfo(GetType(FrmAiSort).Assembly)
+        Assert.Equal({"AiSort", "AiSort", "1.0.0.0", "Copyright © AiSort", "AiSort"}, {Program.Title, Program.ProductName, Program.Version.ToString(), Program.Copyright, Program.CompanyName})
+        Assert.StartsWith("Edits, sorts and compiles", Program.Description)
+        Dim Runner As New ApplicationServices.AssemblyInfo(Reflection.Assembly.GetEntryAssembly())
+        Using S As New Session()
+            S.Form.AboutToolStripMenuItem.PerformClick()
+            Application.DoEvents()
+            Dim About As AboutBox1 = Global.AiSort.My.MyProject.Forms.AboutBox1
+            Assert.True(About.Visible)
+            Assert.Equal("About " & Runner.Title, About.Text)
+            Assert.Equal(Runner.ProductName, About.AiSort.Text)
+            Assert.Equal("Version " & Runner.Version.ToString(), About.LabelVersion.Text)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,149 @@
+Imports System.Reflection
+
+''' <summary>
+''' One start of the program as a user makes it after Settup Folders: a working folder with the
+''' stand-in install's AirportList.txt, builder and countries file, the folders in the registry,
+''' an AiSortAc.dat in the program's folder and the main window open. Dispose closes every window.
+''' </summary>
+Public Class Session
+    Implements IDisposable
+
+    Public Shared ReadOnly Repo As String = FindRepo()
+    Public Shared ReadOnly Sim As String = Path.Combine(Repo, "stubs", "sim")
+    Public Shared ReadOnly Data As String = Path.Combine(Repo, "tests", "data")
+    Public Shared ReadOnly Home As String = Application.StartupPath
+    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "aisort-work-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Scenery As String = Path.Combine(Work, "AI", "Scenery")
+    Public Form As FrmAiSort
+    ''' <summary>Answers the session's dialogs; an unexpected one is cancelled and shows in Dialogs.Seen.</summary>
+    Public ReadOnly Dialogs As New Dialogs()
+
+    Public Sub New(Optional ByVal Open As Boolean = True, Optional ByVal AircraftData As String = "AiSortAc.dat")
+        Directory.CreateDirectory(Scenery)
+        File.Copy(Path.Combine(Sim, "AirportList.txt"), Path.Combine(Work, "AirportList.txt"))
+        Dim Sdk As String = Path.Combine(Sim, "SDK", "Environment Kit", "Traffic Toolbox SDK")
+        File.Copy(Path.Combine(Sdk, "TrafficDatabaseBuilder.exe"), Path.Combine(Work, "TrafficDatabaseBuilder.exe"))
+        File.Copy(Path.Combine(Sdk, "countries_regions.csv"), Path.Combine(Work, "countries_regions.csv"))
+        SaveRegSettings("AiSort", "Folders", "WorkingFolder", Work)
+        SaveRegSettings("AiSort", "Folders", "FsXFolder", Sim)
+        SaveRegSettings("AiSort", "Folders", "SDKFolder", Path.Combine(Sim, "SDK"))
+        SaveRegSettings("AiSort", "Folders", "AiBglFolder", Scenery)
+        SaveRegSettings("AiSort", "Folders", "FsXCfg", Path.Combine(Sim, "fsx.cfg"))
+        File.Delete(Path.Combine(Home, "AirportDatA.txt"))
+        File.Delete(Path.Combine(Home, "AiSortAc.dat"))
+        If AircraftData IsNot Nothing Then File.Copy(Path.Combine(Data, AircraftData), Path.Combine(Home, "AiSortAc.dat"))
+        ' Module state as a fresh start of the program has it.
+        ReDim AIRPORT_NAMES(30000)
+        NUM_AIRCRAFT = -1 : NUM_SCEDS = -1 : TT_FLAG = False : G_CANCEL = False : EDIT_MODE = "" : FIND_NEXT = ""
+        HOLD_LOOP = 0 : HOLDP_LOOP = 0 : PRO_COUNT = 0 : RE_TIMING = False : CURRENT_PLAN = 0 : CURRENT_LEG = 0
+        If Open Then Me.Open()
+    End Sub
+
+    Public Sub Open()
+        Form = Global.AiSort.My.MyProject.Forms.FrmAiSort
+        Form.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Copies a file of tests/data into the working folder, under its own name or another.</summary>
+    Public Function AddData(ByVal Name As String, Optional ByVal AsName As String = Nothing) As String
+        Dim Target As String = Path.Combine(Work, If(AsName, Name))
+        File.Copy(Path.Combine(Data, Name), Target, True)
+        Return Target
+    End Function
+
+    ''' <summary>Loads Scheds_Test.txt and AcTyps_Test.txt through File > Load FsX Schedule.</summary>
+    Public Sub LoadSchedule()
+        AddData("Scheds_Test.txt")
+        AddData("AcTyps_Test.txt")
+        Dialogs.Answer(Path.Combine(Work, "Scheds_Test.txt"))
+        Form.mnuLoadSceds.PerformClick()
+    End Sub
+
+    ''' <summary>Selects the schedule aircraft whose title holds Title and its plan with tail number Tail.</summary>
+    Public Sub SelectPlan(ByVal Title As String, ByVal Tail As String)
+        Form.CmbScedAircraft.SelectedIndex = Form.CmbScedAircraft.Items.Cast(Of String)().ToList().FindIndex(Function(T) T.Contains(Title))
+        Form.CmbSCedPlan.SelectedIndex = Form.CmbSCedPlan.Items.Cast(Of String)().ToList().FindIndex(Function(T) T.Split(","c)(1) = Tail)
+    End Sub
+
+    ''' <summary>The rows of the legs list, each as its cells joined by "|"; the blank last row is left out.</summary>
+    Public Function Legs() As List(Of String)
+        Return Form.LstLegs.Items.Cast(Of ListViewItem)().Where(Function(R) R.Text <> "").Select(Function(R) String.Join("|", R.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(S) S.Text))).ToList()
+    End Function
+
+    ''' <summary>Calls a private routine of a form, where a modal dialog of its own stands between.</summary>
+    Public Shared Function CallPrivate(ByVal Target As Object, ByVal Name As String, ParamArray Args() As Object) As Object
+        Return Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, Args)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dialogs.Dispose()
+        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            Open.Dispose()
+        Next
+        Application.DoEvents()
+        Try
+            Directory.Delete(Work, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Shared Function FindRepo() As String
+        Dim Folder As String = Application.StartupPath
+        Do Until Directory.Exists(Path.Combine(Folder, "stubs", "sim"))
+            Folder = Path.GetDirectoryName(Folder)
+        Loop
+        Return Folder
+    End Function
+End Class
+
+''' <summary>
+''' Answers, in order, the modal dialogs that a job opens while this object lives: a DialogResult
+''' closes a message box with that answer; a String is typed into an input box or a file dialog,
+''' which is then accepted; an Action(Of Form) does what it likes with the dialog. A dialog with no
+''' answer left is cancelled. Seen holds each dialog's title.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+
+    Private ReadOnly Answers As New Queue(Of Object)
+    Public ReadOnly Seen As New List(Of String)
+    Private WithEvents Ticker As New Timer With {.Interval = 100}
+    Private Busy As Form
+
+    Public Sub New()
+        Ticker.Start()
+    End Sub
+
+    Public Sub Answer(ParamArray Answers() As Object)
+        For Each Answer As Object In Answers
+            Me.Answers.Enqueue(Answer)
+        Next
+    End Sub
+
+    Private Shared Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(AllControls(C)))
+    End Function
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        Dim Dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(F) F.Modal AndAlso F.Visible)
+        If Dialog Is Nothing OrElse Dialog Is Busy Then Return
+        Dim Answer As Object = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Cancel)
+        Seen.Add(Dialog.Text)
+        If TypeOf Answer Is Action(Of Form) Then
+            Busy = Dialog
+            CType(Answer, Action(Of Form))(Dialog)
+            Busy = Nothing
+        ElseIf TypeOf Answer Is String Then
+            AllControls(Dialog).First(Function(C) TypeOf C Is TextBox OrElse (TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = CStr(Answer)
+            AllControls(Dialog).OfType(Of Button)().First(Function(B) B.Text = "OK" OrElse B.Text = "Open" OrElse B.Text = "Save").PerformClick()
+        Else
+            Dialog.DialogResult = CType(Answer, DialogResult)
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+        Ticker.Dispose()
+    End Sub
+End Class
