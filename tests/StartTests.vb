@@ -5,7 +5,7 @@ Public Class StartTests
     Public Sub StartReadsTheSavedFoldersAndFillsTheAircraftAndAirportLists()
         Using S As New Session()
             ' Every folder and file checks out, fsx.cfg's path among them, so no red note.
-            Assert.Equal(Path.Combine(Session.Sim, "fsx.cfg"), FSX_CFG)
+            Assert.Equal(Path.Combine(S.SimCopy, "fsx.cfg"), FSX_CFG)
             Assert.Equal("", S.Form.LblNote.Text)
             Assert.Equal(3, S.Form.CmbFsArcraft.Items.Count)
             Assert.Contains("Boeing 737-800 Pacific Northwest , Pacific Northwest", S.Form.CmbFsArcraft.Items.Cast(Of String)())

@@ -14,21 +14,25 @@ Public Class Session
     Public Shared ReadOnly Home As String = Application.StartupPath
     Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "aisort-work-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Scenery As String = Path.Combine(Work, "AI", "Scenery")
+    Public ReadOnly SimCopy As String = Path.Combine(Work, "sim")
+    Public ReadOnly Sdk As String = Path.Combine(SimCopy, "SDK", "Environment Kit", "Traffic Toolbox SDK")
     Public Form As FrmAiSort
     ''' <summary>Answers the session's dialogs; an unexpected one is cancelled and shows in Dialogs.Seen.</summary>
     Public ReadOnly Dialogs As New Dialogs()
 
     Public Sub New(Optional ByVal Open As Boolean = True, Optional ByVal AircraftData As String = "AiSortAc.dat")
+        ' The stand-in install is copied, so that edits to its cfg files stay in this session.
+        My.Computer.FileSystem.CopyDirectory(Sim, SimCopy)
         Directory.CreateDirectory(Scenery)
         File.Copy(Path.Combine(Sim, "AirportList.txt"), Path.Combine(Work, "AirportList.txt"))
-        Dim Sdk As String = Path.Combine(Sim, "SDK", "Environment Kit", "Traffic Toolbox SDK")
-        File.Copy(Path.Combine(Sdk, "TrafficDatabaseBuilder.exe"), Path.Combine(Work, "TrafficDatabaseBuilder.exe"))
-        File.Copy(Path.Combine(Sdk, "countries_regions.csv"), Path.Combine(Work, "countries_regions.csv"))
+        For Each Name As String In {"TrafficDatabaseBuilder.exe", "countries_regions.csv"}
+            File.Copy(Path.Combine(Sdk, Name), Path.Combine(Work, Name))
+        Next
         SaveRegSettings("AiSort", "Folders", "WorkingFolder", Work)
-        SaveRegSettings("AiSort", "Folders", "FsXFolder", Sim)
-        SaveRegSettings("AiSort", "Folders", "SDKFolder", Path.Combine(Sim, "SDK"))
+        SaveRegSettings("AiSort", "Folders", "FsXFolder", SimCopy)
+        SaveRegSettings("AiSort", "Folders", "SDKFolder", Path.Combine(SimCopy, "SDK"))
         SaveRegSettings("AiSort", "Folders", "AiBglFolder", Scenery)
-        SaveRegSettings("AiSort", "Folders", "FsXCfg", Path.Combine(Sim, "fsx.cfg"))
+        SaveRegSettings("AiSort", "Folders", "FsXCfg", Path.Combine(SimCopy, "fsx.cfg"))
         File.Delete(Path.Combine(Home, "AirportDatA.txt"))
         File.Delete(Path.Combine(Home, "AiSortAc.dat"))
         If AircraftData IsNot Nothing Then File.Copy(Path.Combine(Data, AircraftData), Path.Combine(Home, "AiSortAc.dat"))
