@@ -314,6 +314,8 @@ Partial Public Class FrmAiSort
             A = A + 1
             If SCEDS(A).AC_KEY = AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY Then
                 DeletePlan(A)
+                ' The next plan now stands at A, so A is looked at again.
+                A = A - 1
             End If
         Loop
         DeleteAircraft()

@@ -3,7 +3,8 @@ Public Class StartTests
 
     <Fact>
     Public Sub StartReadsTheSavedFoldersAndFillsTheAircraftAndAirportLists()
-        Using S As New Session()
+        Using S As New Session(Open:=False)
+            S.Open()
             ' Every folder and file checks out, fsx.cfg's path among them, so no red note.
             Assert.Equal(Path.Combine(S.SimCopy, "fsx.cfg"), FSX_CFG)
             Assert.Equal("", S.Form.LblNote.Text)
@@ -11,18 +12,10 @@ Public Class StartTests
             Assert.Contains("Boeing 737-800 Pacific Northwest , Pacific Northwest", S.Form.CmbFsArcraft.Items.Cast(Of String)())
             Assert.Equal(4, NUM_AIRPORTS)
             Assert.Equal("Seattle-Tacoma Intl", AIR_PORTS.First(Function(A) A.icao = "KSEA").AP_NAME)
-            Assert.Contains("KGEG", S.Form.CmbAcio.Items.Cast(Of String)())
             Assert.True(File.Exists(Path.Combine(Session.Home, "AirportDatA.txt")))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ASecondStartReadsTheAirportCache()
-        Using S As New Session()
-            S.Form.Dispose()
-            File.Delete(Path.Combine(S.Work, "AirportList.txt"))
+            ' The next start reads the airport cache, sorted by ICAO.
             File.WriteAllText(Path.Combine(S.Work, "AirportList.txt"), "")
-            S.Open()
+            S.Restart()
             Assert.Equal(4, NUM_AIRPORTS)
             Assert.Equal({"CYVR", "KBOI", "KGEG", "KPDX", "KSEA"}, S.Form.CmbAcio.Items.Cast(Of String)().ToArray())
             Assert.Equal("Vancouver Intl", S.Form.CmbAirportName.Items(0))

@@ -40,13 +40,24 @@ Public Class Session
         ReDim AIRPORT_NAMES(30000)
         NUM_AIRCRAFT = -1 : NUM_SCEDS = -1 : TT_FLAG = False : G_CANCEL = False : EDIT_MODE = "" : FIND_NEXT = ""
         HOLD_LOOP = 0 : HOLDP_LOOP = 0 : PRO_COUNT = 0 : RE_TIMING = False : CURRENT_PLAN = 0 : CURRENT_LEG = 0
-        If Open Then Me.Open()
+        If Open Then
+            ' The first start builds the airport cache, as Settup Folders does before its restart.
+            Me.Open()
+            Restart()
+        End If
     End Sub
 
     Public Sub Open()
         Form = Global.AiSort.My.MyProject.Forms.FrmAiSort
         Form.Show()
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Closes the main window and starts again, with module state as a new process has it.</summary>
+    Public Sub Restart()
+        Form.Dispose()
+        ReDim AIRPORT_NAMES(30000)
+        Open()
     End Sub
 
     ''' <summary>Copies a file of tests/data into the working folder, under its own name or another.</summary>
