@@ -143,18 +143,31 @@ Public Class Dialogs
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         Dim Dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(F) F.Modal AndAlso F.Visible)
         If Dialog Is Nothing OrElse Dialog Is Busy Then Return
-        Dim Answer As Object = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Cancel)
+        Dim Answer As Object = If(Answers.Count > 0, Answers.Peek(), DialogResult.Cancel)
         Seen.Add(Dialog.Text)
+        If TypeOf Answer Is String AndAlso Not AllControls(Dialog).Any(Function(C) TypeOf C Is TextBox OrElse TypeOf C Is ComboBox) Then
+            ' A notice on the way to the dialog that takes the text, such as Mono's file dialog
+            ' saying that its start folder is missing.
+            Dialog.DialogResult = DialogResult.OK
+            Return
+        End If
+        If Answers.Count > 0 Then Answers.Dequeue()
+        ' The answer runs from the dialog's message loop, not inside this tick, so that a dialog it
+        ' opens in turn is answered too.
+        Busy = Dialog
+        Dialog.BeginInvoke(CType(Sub() Act(Dialog, Answer), MethodInvoker))
+    End Sub
+
+    Private Sub Act(ByVal Dialog As Form, ByVal Answer As Object)
         If TypeOf Answer Is Action(Of Form) Then
-            Busy = Dialog
             CType(Answer, Action(Of Form))(Dialog)
-            Busy = Nothing
         ElseIf TypeOf Answer Is String Then
             AllControls(Dialog).First(Function(C) TypeOf C Is TextBox OrElse (TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = CStr(Answer)
             AllControls(Dialog).OfType(Of Button)().First(Function(B) B.Text = "OK" OrElse B.Text = "Open" OrElse B.Text = "Save").PerformClick()
         Else
             Dialog.DialogResult = CType(Answer, DialogResult)
         End If
+        Busy = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,0 +1,46 @@
+''' <summary>Job 6: File > Import Fs9 Ttools Plan.</summary>
+Public Class ImportTests
+
+    <Fact>
+    Public Sub AutoImportPairsEveryAircraftSavesTheScheduleAndLoadsIt()
+        Using S As New Session()
+            S.AddData("FlightPlans_Test.txt")
+            S.AddData("Aircraft_Test.txt")
+            SaveRegSettings("AiSort", "Folders", "TtoolsFolder", S.Work)
+            S.Dialogs.Answer(Path.Combine(S.Work, "FlightPlans_Test.txt"), Path.Combine(S.Work, "Scheds_Imported.txt"))
+            S.Form.MnuImport.PerformClick()
+            Assert.Equal({"0,N811PN, 100,ONE_WEEK,IFR", "{", "00800,KPDX,350,501", "01200,KSEA,350,502", "}",
+                          "1,N411CA, 100,ONE_DAY,IFR", "{", "0600,KBOI,250,601", "1000,KSEA,250,602", "}"},
+                         File.ReadAllLines(Path.Combine(S.Work, "Scheds_Imported.txt")))
+            Assert.Equal({"0,Boeing 737-800 Pacific Northwest,460,5,410,10,2935,4500,HARD,17,GATE,50,yes,no",
+                          "1,Dash 8 Q400 Cascade Air,360,5,270,10,1100,1500,HARD|SOFT,14,GATE|RAMP,50,yes,no"},
+                         File.ReadAllLines(Path.Combine(S.Work, "AcTyps_Imported.txt")))
+            ' The result is loaded as a schedule, with arrival times worked out.
+            Assert.False(TT_FLAG)
+            Assert.Equal("Scheds_Imported.txt", S.Form.Label2.Text)
+            S.SelectPlan("Dash 8", "N411CA")
+            Assert.Equal({"06:00|06:57|250|601|KBOI|Boise Air Terminal|", "10:00|10:57|250|602|KSEA|Seattle-Tacoma Intl|"}, S.Legs())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FindNextSkipsAnAircraftAndUseThisAircraftImportsTheNext()
+        Using S As New Session()
+            S.AddData("FlightPlans_Test.txt")
+            S.AddData("Aircraft_Test.txt")
+            SaveRegSettings("AiSort", "Folders", "TtoolsFolder", S.Work)
+            S.Form.ChkAutFind.Checked = False
+            S.Dialogs.Answer(Path.Combine(S.Work, "FlightPlans_Test.txt"))
+            S.Form.MnuImport.PerformClick()
+            ' The first plan's aircraft is found in AiSortAc.dat and waits for the user.
+            Assert.StartsWith("Boeing 737-800 Pacific Northwest", S.Form.CmbFsArcraft.Text)
+            Assert.True(S.Form.ButSelectThisAircraft.Enabled)
+            S.Form.ButFindNext.PerformClick()
+            Assert.StartsWith("Dash 8 Q400 Cascade Air", S.Form.CmbFsArcraft.Text)
+            S.Dialogs.Answer(Path.Combine(S.Work, "Scheds_Imported.txt"))
+            S.Form.ButSelectThisAircraft.PerformClick()
+            Assert.Equal({"0,N411CA, 100,ONE_DAY,IFR", "{", "0600,KBOI,250,601", "1000,KSEA,250,602", "}"},
+                         File.ReadAllLines(Path.Combine(S.Work, "Scheds_Imported.txt")))
+        End Using
+    End Sub
+End Class
