@@ -827,7 +827,8 @@ Partial Public Class FrmCreateAircraftTxt
         AcceptButton = ButSaveToCfg
     End Sub
 
-    Private Sub CmbRwType_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbRwType.TextChanged
+    ' A drop-down list under Mono raises SelectedIndexChanged, not TextChanged, when its choice changes.
+    Private Sub CmbRwType_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbRwType.TextChanged, CmbRwType.SelectedIndexChanged
         ' Empty text leaves column 8 as it was.
         If CmbRwType.Text = "" Then Exit Sub
         LstAircraft.SelectedItems.Item(0).SubItems(8).Text = CmbRwType.Text
@@ -841,7 +842,8 @@ Partial Public Class FrmCreateAircraftTxt
         LstAircraft.SelectedItems.Item(0).SubItems(11).Text = Str(NupDnIfr.Value)
     End Sub
 
-    Private Sub CmbPkType_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbPkType.TextChanged
+    ' A drop-down list under Mono raises SelectedIndexChanged, not TextChanged, when its choice changes.
+    Private Sub CmbPkType_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbPkType.TextChanged, CmbPkType.SelectedIndexChanged
         LstAircraft.SelectedItems.Item(0).SubItems(10).Text = CmbPkType.Text
     End Sub
 

@@ -114,7 +114,8 @@ Module ModAiSort
     <DllImport("kernel32", EntryPoint:="GetLocaleInfoA", SetLastError:=True, CharSet:=CharSet.Ansi, ExactSpelling:=True)> Public Function GetLocaleInfo(ByVal Locale As Long, ByVal LCType As Long, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpLCData As String, ByVal cchData As Long) As Long
     End Function
 
-    Public Declare Function ShellExecute Lib "Shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    ' The strings go as plain ANSI pointers, so that Nothing passes as a null pointer.
+    Public Declare Function ShellExecute Lib "Shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
     Public Const SW_SHOWNORMAL As Integer = 1
 
     Public SIM_OBJECTS() As String

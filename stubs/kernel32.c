@@ -1,8 +1,9 @@
 /* Stand-in for the two profile (.ini) functions of Windows' kernel32.dll that AiSort calls
  * through Config.vb: GetPrivateProfileStringA and WritePrivateProfileStringA. Built as
  * libkernel32.so beside AiSort.exe, where Mono looks for "kernel32".
- * Sections and keys match without regard to case; backslashes in file names are read as
- * slashes; lines may end in LF or CRLF, and added lines follow the file's own line ends. */
+ * Sections and keys match without regard to case; quotes around a value are dropped;
+ * backslashes in file names are read as slashes; lines may end in LF or CRLF, and added lines
+ * follow the file's own line ends. */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -91,8 +92,12 @@ unsigned int GetPrivateProfileStringA(const char *section, const char *key, cons
     const char *value = def ? def : "", *value_end = value + strlen(value), *sec_end;
     size_t n;
     if (size == 0) { free(text); return 0; }
-    if (text && section && key)
-        find_key(text, section, key, &value, &value_end, &sec_end);
+    if (text && section && key && find_key(text, section, key, &value, &value_end, &sec_end)
+        && value_end - value >= 2 && (*value == '"' || *value == '\'') && value_end[-1] == *value) {
+        /* As on Windows, quotes around a value are dropped. */
+        value++;
+        value_end--;
+    }
     n = (size_t)(value_end - value);
     if (n > size - 1) n = size - 1;
     memcpy(buffer, value, n);

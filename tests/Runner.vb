@@ -17,6 +17,7 @@ Public Module Runner
             Return 0
         End If
         Dim Scratch As String = Path.Combine(Path.GetTempPath(), "aisort-tests-" & Process.GetCurrentProcess().Id)
+        Directory.CreateDirectory(Scratch)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Scratch, "registry"))
         Environment.SetEnvironmentVariable(RestartMark, Path.Combine(Scratch, "restarted"))
         Using Tests As AssemblyRunner = AssemblyRunner.WithoutAppDomain(GetType(Runner).Assembly.Location)
@@ -30,6 +31,7 @@ Public Module Runner
                                             Console.WriteLine((Info.TotalTests - Info.TestsFailed - Info.TestsSkipped) & " passed, " & Info.TestsFailed & " failed, " & Info.TestsSkipped & " skipped")
                                             Finished.Set()
                                         End Sub
+            If Environment.GetEnvironmentVariable("AISORT_TESTS") IsNot Nothing Then Tests.TestCaseFilter = Function(T) T.DisplayName.Contains(Environment.GetEnvironmentVariable("AISORT_TESTS"))
             Tests.Start(parallel:=False)
             Finished.WaitOne()
             Do While Tests.Status <> AssemblyRunnerStatus.Idle

@@ -56,4 +56,87 @@ Public Class SetupTests
         Loop
         Assert.True(File.Exists(RestartMark))
     End Sub
+    Private Shared Function Titles(ByVal Editor As FrmCreateAircraftTxt) As String()
+        Return Editor.LstAircraft.Items.Cast(Of ListViewItem)().Select(Function(I) I.Text).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub AircraftEditorScansTheCfgsSavesAnEditToTheCfgAndSavesAiSortAcDat()
+        Using S As New Session(AircraftData:=Nothing)
+            Dim Scanned, Ascending, Descending As String()
+            Dim Cfg As String = Path.Combine(S.SimCopy, "SimObjects", "Airplanes", "Dash8_Q400", "Aircraft.cfg")
+            S.Dialogs.Answer(CType(Sub(F As Form)
+                                       Dim D As FrmCreateAircraftTxt = CType(F, FrmCreateAircraftTxt)
+                                       Scanned = Titles(D)
+                                       Session.CallPrivate(D.LstAircraft, "OnColumnClick", New ColumnClickEventArgs(0))
+                                       Ascending = Titles(D)
+                                       Session.CallPrivate(D.LstAircraft, "OnColumnClick", New ColumnClickEventArgs(0))
+                                       Descending = Titles(D)
+                                       D.LstAircraft.Items.Cast(Of ListViewItem)().First(Function(I) I.Text.StartsWith("Dash 8")).Selected = True
+                                       Session.CallPrivate(D, "LstAircraft_Click", Nothing, EventArgs.Empty)
+                                       D.CmbPkType.SelectedIndex = D.CmbPkType.Items.IndexOf("RAMP")
+                                       D.ButSaveToCfg.Enabled = True
+                                       D.ButSaveToCfg.PerformClick()
+                                       D.ButSave.PerformClick()
+                                   End Sub, Action(Of Form)))
+            S.Form.MnuEditAisortAc_Dat.PerformClick()
+            Assert.Equal(4, Scanned.Length)
+            Assert.Equal({"Boeing 737-800 Cascade Air", "Boeing 737-800 Pacific Northwest", "Cessna 208 Caravan Island Freight", "Dash 8 Q400 Cascade Air"}, Ascending)
+            Assert.Equal(Ascending.Reverse(), Descending)
+            ' The edit lands in the variant's own section of the cfg, which keeps its CRLF lines.
+            Dim Text As String = File.ReadAllText(Cfg)
+            Assert.Contains("[fltsim.0]" & vbCrLf & "title=Dash 8 Q400 Cascade Air", Text)
+            Assert.Contains("atc_parking_types=RAMP" & vbCrLf, Text)
+            Assert.DoesNotContain("GATE,RAMP", Text)
+            Dim Saved As String() = File.ReadAllLines(Path.Combine(Session.Home, "AiSortAc.dat"))
+            Assert.Equal(4, Saved.Length)
+            Assert.Equal("RAMP", Saved.Single(Function(L) L.StartsWith("Dash 8")).Split(","c)(10))
+            ' The main window's aircraft list is filled from the file just saved.
+            Assert.Equal(4, S.Form.CmbFsArcraft.Items.Count)
+            Assert.True(S.Form.ConMAddNewAircraft.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AircraftEditorOpensOnASavedAiSortAcDatAndRebuildRescans()
+        Using S As New Session()
+            Dim Opened, Rebuilt As String()
+            S.Dialogs.Answer(CType(Sub(F As Form)
+                                       Dim D As FrmCreateAircraftTxt = CType(F, FrmCreateAircraftTxt)
+                                       Opened = Titles(D)
+                                       D.MnuCreateAircraftTxt.PerformClick()
+                                       Rebuilt = Titles(D)
+                                       D.SaveAsToolStripMenuItem.PerformClick()
+                                   End Sub, Action(Of Form)))
+            S.Form.MnuEditAisortAc_Dat.PerformClick()
+            Assert.Equal(File.ReadAllLines(Path.Combine(Session.Data, "AiSortAc.dat")).Select(Function(L) L.Split(","c)(0)), Opened)
+            Assert.Equal(4, Rebuilt.Length)
+            Assert.Equal(4, File.ReadAllLines(Path.Combine(Session.Home, "AiSortAc.dat")).Length)
+            Assert.Equal(4, S.Form.CmbFsArcraft.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditAirportNamesRewritesTheNamesRebuildsTheInfoAndRestarts()
+        Dim Names As String = Path.Combine(Session.Home, "AirportNames.txt")
+        Dim Shipped As String = File.ReadAllText(Names)
+        Try
+            Using S As New Session()
+                File.Delete(RestartMark)
+                S.Form.MnuEditAirportNames.PerformClick()
+                Session.CallPrivate(S.Form, "CmbAcio_GotFocus", Nothing, EventArgs.Empty)
+                S.Form.CmbAcio.Text = "KBOI"
+                Assert.Equal("Boise Air Terminal", S.Form.CmbAirportName.Text)
+                S.Dialogs.Answer("Boise Airport")
+                S.Form.ConmEditThisAircraftName.PerformClick()
+                S.Form.ButOk.PerformClick()
+                Assert.Contains("KBOI,Boise Airport", File.ReadAllLines(Names))
+                Assert.Contains("KPDX,Portland Intl", File.ReadAllLines(Names))
+                Assert.Contains("Boise Airport", File.ReadAllLines(Path.Combine(Session.Home, "AirportDatA.txt")).Single(Function(L) L.StartsWith("KBOI,")))
+                AssertRestarted()
+            End Using
+        Finally
+            File.WriteAllText(Names, Shipped)
+        End Try
+    End Sub
 End Class

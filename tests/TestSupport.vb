@@ -93,10 +93,20 @@ Public Class Session
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Dialogs.Dispose()
+        If Dialogs.Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Dialogs.Failure).Throw()
         For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             Open.Dispose()
         Next
+        ' Forms closed as dialogs are only hidden; a new start of the program has none of them.
+        With Global.AiSort.My.MyProject.Forms
+            .FrmCreateAircraftTxt = Nothing
+            .FrmCreateAutoFps = Nothing
+            .FrmFindFolders = Nothing
+            .AboutBox1 = Nothing
+        End With
         Application.DoEvents()
+        ' Compile makes the working folder the current one; it is about to go.
+        Environment.CurrentDirectory = Home
         Try
             Directory.Delete(Work, True)
         Catch
@@ -125,6 +135,9 @@ Public Class Dialogs
     Public ReadOnly Seen As New List(Of String)
     Private WithEvents Ticker As New Timer With {.Interval = 100}
     Private Busy As Form
+    Private Candidate As Form
+    Private Waited As Integer
+    Public Failure As Exception
 
     Public Sub New()
         Ticker.Start()
@@ -143,6 +156,13 @@ Public Class Dialogs
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         Dim Dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(F) F.Modal AndAlso F.Visible)
         If Dialog Is Nothing OrElse Dialog Is Busy Then Return
+        ' A dialog is answered once it has stood for a few ticks, so that its Load has finished.
+        If Dialog IsNot Candidate Then
+            Candidate = Dialog
+            Waited = 0
+        End If
+        Waited += 1
+        If Waited < 3 Then Return
         Dim Answer As Object = If(Answers.Count > 0, Answers.Peek(), DialogResult.Cancel)
         Seen.Add(Dialog.Text)
         If TypeOf Answer Is String AndAlso Not AllControls(Dialog).Any(Function(C) TypeOf C Is TextBox OrElse TypeOf C Is ComboBox) Then
@@ -159,14 +179,20 @@ Public Class Dialogs
     End Sub
 
     Private Sub Act(ByVal Dialog As Form, ByVal Answer As Object)
-        If TypeOf Answer Is Action(Of Form) Then
-            CType(Answer, Action(Of Form))(Dialog)
-        ElseIf TypeOf Answer Is String Then
-            AllControls(Dialog).First(Function(C) TypeOf C Is TextBox OrElse (TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = CStr(Answer)
-            AllControls(Dialog).OfType(Of Button)().First(Function(B) B.Text = "OK" OrElse B.Text = "Open" OrElse B.Text = "Save").PerformClick()
-        Else
-            Dialog.DialogResult = CType(Answer, DialogResult)
-        End If
+        Try
+            If TypeOf Answer Is Action(Of Form) Then
+                CType(Answer, Action(Of Form))(Dialog)
+            ElseIf TypeOf Answer Is String Then
+                AllControls(Dialog).First(Function(C) TypeOf C Is TextBox OrElse (TypeOf C Is ComboBox AndAlso CType(C, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = CStr(Answer)
+                AllControls(Dialog).OfType(Of Button)().First(Function(B) B.Text = "OK" OrElse B.Text = "Open" OrElse B.Text = "Save").PerformClick()
+            Else
+                Dialog.DialogResult = CType(Answer, DialogResult)
+            End If
+        Catch Ex As Exception
+            ' The test fails with this when the session ends, rather than waiting on the dialog.
+            Failure = Ex
+            Dialog.DialogResult = DialogResult.Cancel
+        End Try
         Busy = Nothing
     End Sub
 
