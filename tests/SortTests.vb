@@ -73,4 +73,18 @@ Public Class SortTests
             Assert.Equal(430, Val(SCEDS(1).DEP_TIME(1)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub APlanTooLongForItsPeriodStopsTheSort()
+        Using S As New Session()
+            S.LoadSchedule()
+            ' Four legs with 45 minutes of parking each cannot repeat every hour.
+            SCEDS(2).REPEAT = "ONE_HOUR"
+            S.Dialogs.Answer(DialogResult.OK)
+            S.Form.MnuSort.PerformClick()
+            Assert.Equal("Leg Timing Error", S.Dialogs.Seen.Last())
+            Assert.Equal("Resume Sort", S.Form.ButFindNext.Text)
+            Assert.Equal("TWO_HOURS", IN_CREASE)
+        End Using
+    End Sub
 End Class
