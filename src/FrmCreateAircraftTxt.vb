@@ -262,6 +262,8 @@ Partial Public Class FrmCreateAircraftTxt
     End Sub
 
     Private Sub ButCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButCancel.Click
+        ' Closing a dialog only hides it; unlike Hide, it also gives the owner back its input under
+        ' Mono.
         Me.Close()
     End Sub
 

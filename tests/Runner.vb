@@ -1,5 +1,3 @@
-Imports Xunit.Runners
-
 ''' <summary>
 ''' Runs this assembly's tests in its own process, so that the program's folder
 ''' (Application.StartupPath) is the folder that holds AiSort.exe and the files beside it. The
@@ -38,6 +36,10 @@ Public Module Runner
                 Threading.Thread.Sleep(50)
             Loop
         End Using
+        Try
+            Directory.Delete(Scratch, True)
+        Catch
+        End Try
         Return If(Failed = 0, 0, 1)
     End Function
 End Module

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' One start of the program as a user makes it after Settup Folders: a working folder with the
 ''' stand-in install's AirportList.txt, builder and countries file, the folders in the registry,
