@@ -62,7 +62,7 @@ Public Class SetupTests
 
     <Fact>
     Public Sub AircraftEditorScansTheCfgsSavesAnEditToTheCfgAndSavesAiSortAcDat()
-        Using S As New Session(AircraftData:=Nothing)
+        Using S As New Session(AircraftData:=False)
             Dim Scanned, Ascending, Descending As String()
             Dim Cfg As String = Path.Combine(S.SimCopy, "SimObjects", "Airplanes", "Dash8_Q400", "Aircraft.cfg")
             S.Dialogs.Answer(CType(Sub(F As Form)

@@ -24,7 +24,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub AMissingFolderOrFileGivesTheRedNote()
-        Using S As New Session(Open:=False, AircraftData:=Nothing)
+        Using S As New Session(Open:=False, AircraftData:=False)
             S.Open()
             Assert.Equal(Color.Red, S.Form.LblNote.ForeColor)
             Assert.StartsWith("Some of the Folders Or Files Are not Found", S.Form.LblNote.Text)

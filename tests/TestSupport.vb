@@ -18,7 +18,7 @@ Public Class Session
     ''' <summary>Answers the session's dialogs; an unexpected one is cancelled and shows in Dialogs.Seen.</summary>
     Public ReadOnly Dialogs As New Dialogs()
 
-    Public Sub New(Optional ByVal Open As Boolean = True, Optional ByVal AircraftData As String = "AiSortAc.dat")
+    Public Sub New(Optional ByVal Open As Boolean = True, Optional ByVal AircraftData As Boolean = True)
         ' The stand-in install is copied, so that edits to its cfg files stay in this session.
         My.Computer.FileSystem.CopyDirectory(Sim, SimCopy)
         Directory.CreateDirectory(Scenery)
@@ -33,9 +33,8 @@ Public Class Session
         SaveRegSettings("AiSort", "Folders", "FsXCfg", Path.Combine(SimCopy, "fsx.cfg"))
         File.Delete(Path.Combine(Home, "AirportDatA.txt"))
         File.Delete(Path.Combine(Home, "AiSortAc.dat"))
-        If AircraftData IsNot Nothing Then File.Copy(Path.Combine(Data, AircraftData), Path.Combine(Home, "AiSortAc.dat"))
+        If AircraftData Then File.Copy(Path.Combine(Data, "AiSortAc.dat"), Path.Combine(Home, "AiSortAc.dat"))
         ' Module state as a fresh start of the program has it.
-        ReDim AIRPORT_NAMES(30000)
         NUM_AIRCRAFT = -1 : NUM_SCEDS = -1 : TT_FLAG = False : G_CANCEL = False : EDIT_MODE = "" : FIND_NEXT = ""
         HOLD_LOOP = 0 : HOLDP_LOOP = 0 : PRO_COUNT = 0 : RE_TIMING = False : CURRENT_PLAN = 0 : CURRENT_LEG = 0
         If Open Then
@@ -46,15 +45,15 @@ Public Class Session
     End Sub
 
     Public Sub Open()
+        ReDim AIRPORT_NAMES(30000)
         Form = Global.AiSort.My.MyProject.Forms.FrmAiSort
         Form.Show()
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Closes the main window and starts again, with module state as a new process has it.</summary>
+    ''' <summary>Closes the main window and starts again, as Settup Folders' restart does.</summary>
     Public Sub Restart()
         Form.Dispose()
-        ReDim AIRPORT_NAMES(30000)
         Open()
     End Sub
 
