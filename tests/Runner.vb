@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Runs this assembly's tests in its own process, so that the program's folder
-''' (Application.StartupPath) is the folder that holds AiSort.exe and the files beside it. The
-''' registry is kept in a folder of the run's own. A second start of this runner, which is what
-''' the program's Application.Restart makes, only leaves a mark that the tests read.
+''' (Application.StartupPath) is the folder that holds AiSort.exe and the files beside it. A
+''' second start of this runner, which is what the program's Application.Restart makes, only
+''' leaves a mark that the tests read.
 ''' </summary>
 Public Module Runner
     Public Const RestartMark As String = "AISORT_TESTS_RESTART_MARK"
@@ -16,7 +16,6 @@ Public Module Runner
         End If
         Dim Scratch As String = Path.Combine(Path.GetTempPath(), "aisort-tests-" & Process.GetCurrentProcess().Id)
         Directory.CreateDirectory(Scratch)
-        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Path.Combine(Scratch, "registry"))
         Environment.SetEnvironmentVariable(RestartMark, Path.Combine(Scratch, "restarted"))
         Using Tests As AssemblyRunner = AssemblyRunner.WithoutAppDomain(GetType(Runner).Assembly.Location)
             Tests.OnTestStarting = Sub(Info) Console.WriteLine("START " & Info.TestDisplayName)
