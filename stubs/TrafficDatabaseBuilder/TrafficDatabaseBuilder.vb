@@ -6,8 +6,13 @@
 ' the list lacks, and for each aircraft that fits no PARKING line of an airport it uses.
 Module TrafficDatabaseBuilder
 
+    ' File names come with Windows' backslashes.
+    Private Function LocalPath(ByVal Name As String) As String
+        Return Name.Replace("\"c, IO.Path.DirectorySeparatorChar)
+    End Function
+
     Private Function Lines(ByVal Name As String) As String()
-        Return IO.File.ReadAllLines(Name.Replace("\"c, IO.Path.DirectorySeparatorChar))
+        Return IO.File.ReadAllLines(LocalPath(Name))
     End Function
 
     ' An aircraft (AcTyps fields 9, radius, and 10, parking types) fits a PARKING line whose type
@@ -94,7 +99,7 @@ Module TrafficDatabaseBuilder
         Log.Insert(0, "Read " & Airports.Count & " airports, " & Aircraft.Count & " aircraft types, " & Plans & " flight plans with " & Legs & " legs")
         IO.File.WriteAllLines(Switches("Output"), New String() {"Traffic database stand-in", Log(0)})
         Log.Add("Wrote " & Switches("Output"))
-        IO.File.WriteAllLines(Switches("Log").Replace("\"c, IO.Path.DirectorySeparatorChar), Log)
+        IO.File.WriteAllLines(LocalPath(Switches("Log")), Log)
         Return 0
     End Function
 End Module
