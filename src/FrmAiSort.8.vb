@@ -99,7 +99,7 @@ Partial Public Class FrmAiSort
         Dim lngFoundItem As Long
         lngFoundItem = CmbAirportName.FindStringExact(CmbAirportName.Text)
         ' This relies on CmbAcio holding its entries at the same indices as CmbAirportName.
-        If lngFoundItem > 0 Then
+        If lngFoundItem > -1 Then
             CmbAirportName.SelectedIndex = lngFoundItem
             ' When IcaoFlag is set, the ICAO box is not overwritten from the name box.
             If Not IcaoFlag Then

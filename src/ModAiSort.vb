@@ -1111,6 +1111,7 @@ Module ModAiSort
         temp = -1
 
         If ReportFileStatus(HOME_DIR + "\AirportDatA.txt") = "no" Or Flagg = True Then
+            ReDim AIRPORT_NAMES(30000)
             Try
                 oReader = My.Computer.FileSystem.OpenTextFieldParser(HOME_DIR + "\AirportNames.txt")
                 ' Define the field delimiters: we're using commas.
@@ -1162,10 +1163,6 @@ Module ModAiSort
                         Next
                     End If
                     If AIR_PORTS(temp).AP_NAME = "" Then AIR_PORTS(temp).AP_NAME = " "
-                    ' Both combo boxes get one item per row in the same order, so an index in one
-                    ' names the same entry in the other.
-                    FrmAiSort.CmbAcio.Items.Add(AIR_PORTS(temp).icao)
-                    FrmAiSort.CmbAirportName.Items.Add(AIR_PORTS(temp).AP_NAME)
                 End While
             Catch ex As Exception
                 MsgBox(oReader1.ErrorLine)
@@ -1187,6 +1184,10 @@ Module ModAiSort
                 ' back the same on any system. Val ignores the leading space Str puts before
                 ' positive numbers.
                 inFile.WriteLine(AIR_PORTS(temp).icao + "," + Str(AIR_PORTS(temp).LAT) + "," + Str(AIR_PORTS(temp).LON) + "," + Str(AIR_PORTS(temp).Alt) + "," + AIR_PORTS(temp).AIRSP + "," & AIR_PORTS(temp).NACT & "," + Str(AIR_PORTS(temp).TSCL) + "," + AIR_PORTS(temp).COUNTRY + "," + AIR_PORTS(temp).AP_NAME)
+                ' Both combo boxes get one item per airport in the same order, so an index in one
+                ' names the same entry in the other.
+                FrmAiSort.CmbAcio.Items.Add(AIR_PORTS(temp).icao)
+                FrmAiSort.CmbAirportName.Items.Add(AIR_PORTS(temp).AP_NAME)
             Next temp
             inFile.Flush()
             inFile.Close()
