@@ -497,8 +497,9 @@ Partial Public Class FrmCreateAircraftTxt
 
         ' When no usable path was found, the default airplanes folder is scanned.
         If Cntr = -1 Then
+            ReDim SIM_OBJECTS(0)
             SIM_OBJECTS(0) = "SimObjects\Airplanes"
-            Cntr = 1
+            Cntr = 0
         End If
 
 
@@ -667,6 +668,7 @@ Partial Public Class FrmCreateAircraftTxt
                                 If LndngSpot = 24 Or LndngSpot = 25 Then LndngSpot = 26
                             Else
                                 LndngSpot = "0"
+                                Rving = 0
                             End If
 
 
@@ -842,6 +844,17 @@ Partial Public Class FrmCreateAircraftTxt
 
     Private Sub NupDnIfr_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NupDnIfr.ValueChanged
         LstAircraft.SelectedItems.Item(0).SubItems(11).Text = Str(NupDnIfr.Value)
+    End Sub
+
+    ' Auto writes column 12 and T G column 13, each "yes" or "no" as FillLstFromCfgs writes them.
+    Private Sub ChAutoTg_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChAuto.CheckedChanged, ChTg.CheckedChanged
+        Dim Column As Integer = 12
+        If sender Is ChTg Then Column = 13
+        If CType(sender, CheckBox).Checked Then
+            LstAircraft.SelectedItems.Item(0).SubItems(Column).Text = "yes"
+        Else
+            LstAircraft.SelectedItems.Item(0).SubItems(Column).Text = "no"
+        End If
     End Sub
 
     ' A drop-down list under Mono raises SelectedIndexChanged, not TextChanged, when its choice changes.

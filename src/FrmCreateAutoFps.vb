@@ -236,7 +236,7 @@ l1:     Next i
         NumAutoAircraft = NumAirPorts 'Store the total number of chosen planes
         Label1.Text = "Collecting AirPorts "
         Application.DoEvents()
-        NumAirPorts = -1
+        NumAutoAirports = -1
         CheckedChildren = -1
         For Each ValI In TvAirports.Nodes
             For Each ti In ValI.Nodes
