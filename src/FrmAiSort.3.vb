@@ -352,9 +352,9 @@ Partial Public Class FrmAiSort
                         LblNote.ForeColor = Color.Green
                         LblNote.Text = "importing Sched Number " & NUM_SCEDS
                         ReDim Preserve SCEDS(NUM_SCEDS)
-                        ' AC_KEY is set to NUM_AIRCRAFT, and the cruise lookup below finds the
-                        ' aircraft by this value through AIRCRAFT_KEY.
-                        SCEDS(NUM_SCEDS).AC_KEY = NUM_AIRCRAFT
+                        ' AC_KEY is the chosen aircraft's key, and the cruise lookup below finds
+                        ' the aircraft by this value through AIRCRAFT_KEY.
+                        SCEDS(NUM_SCEDS).AC_KEY = AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY
                         SCEDS(NUM_SCEDS).TAIL_NUM = ArrayOfItems(1)
                         'this is actually the plan name and is used a few lines down...
                         PlanSelected = ArrayOfItems(1)
@@ -450,14 +450,15 @@ Partial Public Class FrmAiSort
                 MnuFindNext.PerformClick()
             Case "AddNewAircraft"
                 GetAircraftFromCmbFSAircraft()
-                Dim TempAirLine As String = FindAirline(AIRCRAFT(NUM_AIRCRAFT).TITLE)
+                Dim TempAirLine As String = FindAirline(AIRCRAFT(CURRENT_AIRCRAFT).TITLE)
                 ' The key comes first, so Val on the first field in
-                ' CmbScedAircraft_SelectedIndexChanged can still read it despite the spaces.
-                CmbScedAircraft.Items.Add(AIRCRAFT(NUM_AIRCRAFT).AIRCRAFT_KEY & " , " & AIRCRAFT(NUM_AIRCRAFT).TITLE & TempAirLine)
+                ' CmbScedAircraft_SelectedIndexChanged can still read it despite the spaces. An
+                ' aircraft the schedule already has keeps its own row.
+                If CURRENT_AIRCRAFT = CmbScedAircraft.Items.Count Then CmbScedAircraft.Items.Add(AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY & " , " & AIRCRAFT(CURRENT_AIRCRAFT).TITLE & TempAirLine)
 
-                ' Selecting the new item raises CmbScedAircraft_SelectedIndexChanged, which loads
-                ' its plans.
-                CmbScedAircraft.SelectedIndex = CmbScedAircraft.Items.Count - 1
+                ' Selecting the aircraft's item raises CmbScedAircraft_SelectedIndexChanged, which
+                ' loads its plans.
+                CmbScedAircraft.SelectedIndex = CURRENT_AIRCRAFT
                 CmbFsArcraft.Enabled = False
 
                 Me.Cursor = Cursors.Default
@@ -476,6 +477,7 @@ Partial Public Class FrmAiSort
                 ' Restoring the index raises the change handler, which reloads the plans for that
                 ' aircraft.
                 CmbScedAircraft.SelectedIndex = CURRENT_AIRCRAFT
+                MnuSave.Enabled = True
                 EDIT_MODE = "compiled"
                 EnableMenus()
         End Select

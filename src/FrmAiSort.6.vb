@@ -493,7 +493,7 @@ Partial Public Class FrmAiSort
         b = InStr(FSX_SCEDS_FILE_NAME, ".", CompareMethod.Text)
         BGL_SCEDS_FILE_NAME = Mid(FSX_SCEDS_FILE_NAME, 1, b - 1) & ".Bgl"
 
-        If ReportFileStatus(BGL_SCEDS_FILE_NAME) = "yes" Then MnuMoveBgl.Enabled = True Else MnuMoveBgl.Enabled = False
+        If ReportFileStatus(FSX_TRAFFIC_FOLDER & "\" & BGL_SCEDS_FILE_NAME) = "yes" Then MnuMoveBgl.Enabled = True Else MnuMoveBgl.Enabled = False
         Cursor = Cursors.Default
         'enable the edit menu
 

@@ -195,6 +195,7 @@ Partial Public Class FrmAiSort
         End If
 
         MakeTnVisible(True)
+        CmbRepeat.Enabled = True
         CmbRepeat.SelectedIndex = 0
         CmbIFRVFR.SelectedIndex = 1
         ' No existing plan stays selected while a new tail number is entered.
@@ -249,6 +250,7 @@ Partial Public Class FrmAiSort
                         ' An empty list gives NUM_AIRCRAFT -1, and then this loop does not run.
                         For I = 0 To NUM_AIRCRAFT
                             If Trim$(AIRCRAFT(I).TITLE) = Trim$(Fields(0)) Then
+                                CURRENT_AIRCRAFT = I
                                 Exit Do
                             End If
                         Next
@@ -528,7 +530,7 @@ Partial Public Class FrmAiSort
 
     Private Sub MnuFindAirport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFindAirport.Click
         ' NUM_SCEDS is the last index, so -1 means no plans are loaded and 0 means one is loaded.
-        If NUM_SCEDS <= 0 Then
+        If NUM_SCEDS < 0 Then
             Exit Sub
         End If
         FIND_NEXT = "FindICAO"

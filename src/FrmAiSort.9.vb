@@ -72,7 +72,7 @@ Partial Public Class FrmAiSort
         SELECTED_ICAO = InputBox("USE this to find an unregognized ICAO", "", "")
         MnuFindNext.Enabled = True
         ButFindNext.Enabled = True
-        If NUM_SCEDS > 0 Then
+        If NUM_SCEDS > -1 Then
             FIND_NEXT = "FindICAO"
             ButFindNext.Text = "Find Next"
             ' Resets the search position so the search starts from the first entry.

@@ -224,7 +224,7 @@ Partial Public Class FrmAiSort
         Else
             CmbTnGDay.Enabled = False
             CmbTnGDay.SelectedIndex = -1
-            DTPDeparture.Text = ""
+            DTPTnG.Text = ""
             DTPTnG.Enabled = False
         End If
     End Sub
@@ -456,6 +456,7 @@ Partial Public Class FrmAiSort
             LblNote.Text = "Please save scheds Before compiling"
             LblNote.Refresh()
             HOLD_LOOP = 0
+            HOLDP_LOOP = 0
             PRO_COUNT = 0
             RE_TIMING = False
             SORT_CANCELED = False
@@ -480,7 +481,11 @@ Partial Public Class FrmAiSort
 
             Else
 
+                ' Save As, hidden while importing, is made available for its click as the end of an
+                ' import does.
+                MnuSaveAs.Visible = True : MnuSaveAs.Enabled = True
                 MnuSaveAs.PerformClick()
+                MnuSaveAs.Visible = False : MnuSaveAs.Enabled = False
                 Cursor = System.Windows.Forms.Cursors.WaitCursor
 
                 LstLegs.Items.Clear()
