@@ -10,6 +10,11 @@ Public Class AutoPlanTests
             Assert.Equal(3, D.LVAirCraft.Items.Count)
             Assert.Equal({"Canada", "United States"}, D.TvAirports.Nodes.Cast(Of TreeNode)().Select(Function(N) N.Text))
             D.LVAirCraft.Items.Cast(Of ListViewItem)().First(Function(I) I.SubItems(2).Text.StartsWith("Boeing")).Checked = True
+            ' One airport is not enough; once it is unticked, it is not among the next try's.
+            D.TvAirports.Nodes(1).Nodes.Cast(Of TreeNode)().First(Function(N) N.Text.StartsWith("KBOI")).Checked = True
+            S.Dialogs.Answer(Path.Combine(S.Work, "Scheds_Auto.txt"), DialogResult.OK)
+            D.ButCreatePlans.PerformClick()
+            Assert.False(File.Exists(Path.Combine(S.Work, "AutoAps.txt")))
             For Each Airport As TreeNode In D.TvAirports.Nodes(1).Nodes
                 Airport.Checked = Airport.Text.StartsWith("KGEG") OrElse Airport.Text.StartsWith("KSEA")
             Next

@@ -55,10 +55,16 @@ Public Class EditTests
             S.SelectPlan("Dash 8", "N401CA")
             S.Form.LstLegs.Items(1).Selected = True
             S.Form.ConMEdit.PerformClick()
-            TypeIcao(S, "KGEG")
+            ' Allowing a touch and go and taking it back leaves the departure as it was.
+            S.Form.ChChkAllowTnG.Checked = True
+            S.Form.ChChkAllowTnG.Checked = False
+            Assert.Equal("10:00", S.Form.DTPDeparture.Text)
+            ' The airport is chosen by its name, the first of the name list.
+            Session.CallPrivate(S.Form, "CmbAirportName_GotFocus", Nothing, EventArgs.Empty)
+            S.Form.CmbAirportName.Text = "Vancouver Intl"
             S.Form.ButOk.PerformClick()
-            Assert.Equal("10:00|10:41|250|302|KGEG|Spokane Intl|", S.Legs()(1))
-            Assert.Equal("KGEG", SCEDS(2).DESTINATION(1))
+            Assert.Equal("10:00|11:14|250|302|CYVR|Vancouver Intl|", S.Legs()(1))
+            Assert.Equal("CYVR", SCEDS(2).DESTINATION(1))
         End Using
     End Sub
 
@@ -117,7 +123,12 @@ Public Class EditTests
         Using S As New Session()
             S.LoadSchedule()
             S.SelectPlan("737", "N801PN")
+            ' Editing a weekly plan locks its repeat; a new plan has it free again.
+            S.Form.ConMEditTailNum.PerformClick()
+            Assert.False(S.Form.CmbRepeat.Enabled)
+            S.Form.ButOk.PerformClick()
             S.Form.ConMAddNewTailNum.PerformClick()
+            Assert.True(S.Form.CmbRepeat.Enabled)
             S.Form.TxtTailNumber.Text = "N803PN"
             S.Form.NupdDensity.Value = 50
             S.Form.CmbRepeat.SelectedIndex = 1
@@ -176,6 +187,17 @@ Public Class EditTests
             Assert.Equal(2L, NUM_AIRCRAFT)
             Assert.Equal({"Cessna 208 Caravan Island Freight", "175", "250", "1070", "10", "7", "RAMP"}, {AIRCRAFT(2).TITLE, AIRCRAFT(2).CRUISE, AIRCRAFT(2).MAX_ALT, AIRCRAFT(2).MAX_RANGE, AIRCRAFT(2).MIN_RANGE, AIRCRAFT(2).PARK_RADIUS, AIRCRAFT(2).PARKING_TYPES})
             Assert.Equal("2 , Cessna 208 Caravan Island Freight , Island Freight", S.Form.CmbScedAircraft.Text)
+            ' An aircraft the schedule already has is chosen, not added again, and takes a new plan.
+            S.Form.ConMAddNewAircraft.PerformClick()
+            S.Form.CmbFsArcraft.SelectedIndex = S.Form.CmbFsArcraft.FindString("Boeing")
+            S.Form.ButSelectThisAircraft.PerformClick()
+            Assert.Equal(2L, NUM_AIRCRAFT)
+            Assert.Equal(3, S.Form.CmbScedAircraft.Items.Count)
+            Assert.StartsWith("0,Boeing 737-800 Pacific Northwest", S.Form.CmbScedAircraft.Text)
+            S.Form.ConMAddNewTailNum.PerformClick()
+            S.Form.TxtTailNumber.Text = "N803PN"
+            S.Form.ButOk.PerformClick()
+            Assert.Equal({"N803PN", "0"}, {SCEDS(3).TAIL_NUM, CStr(SCEDS(3).AC_KEY)})
         End Using
     End Sub
 
@@ -197,6 +219,9 @@ Public Class EditTests
     Public Sub ReplaceThisAircraftPutsAnotherOnItsPlans()
         Using S As New Session()
             S.LoadSchedule()
+            ' After a save, the replacement can be saved again.
+            S.Form.MnuSave.PerformClick()
+            Assert.False(S.Form.MnuSave.Enabled)
             S.Form.CmbScedAircraft.SelectedIndex = 1
             S.Form.ConMChangeAirCraft.PerformClick()
             S.Form.CmbFsArcraft.SelectedIndex = S.Form.CmbFsArcraft.FindString("Cessna")
@@ -205,6 +230,7 @@ Public Class EditTests
             Assert.Equal({"Cessna 208 Caravan Island Freight", "1", "175"}, {AIRCRAFT(1).TITLE, CStr(AIRCRAFT(1).AIRCRAFT_KEY), AIRCRAFT(1).CRUISE})
             Assert.StartsWith("1,Cessna 208 Caravan Island Freight", S.Form.CmbScedAircraft.Text)
             Assert.Equal({"1,N401CA,100,ONE_DAY,IFR"}, S.Form.CmbSCedPlan.Items.Cast(Of String)().ToArray())
+            Assert.True(S.Form.MnuSave.Enabled)
         End Using
     End Sub
 End Class

@@ -32,4 +32,22 @@ Public Class FindTests
             Assert.Equal("N401CA leg 0", Shown(S))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub BothFindsSearchAScheduleOfOnePlan()
+        Using S As New Session()
+            ' The first plan of Scheds_Test.txt alone.
+            File.WriteAllLines(Path.Combine(S.Work, "Scheds_One.txt"), File.ReadAllLines(Path.Combine(Session.Data, "Scheds_Test.txt")).Take(7))
+            S.AddData("AcTyps_Test.txt", "AcTyps_One.txt")
+            S.Dialogs.Answer(Path.Combine(S.Work, "Scheds_One.txt"), "KGEG")
+            S.Form.mnuLoadSceds.PerformClick()
+            Assert.Equal(0L, NUM_SCEDS)
+            S.Form.MnuFindAirport.PerformClick()
+            S.Form.CmbAcio.Text = "KSEA"
+            S.Form.ButFindNext.PerformClick()
+            Assert.Equal("N801PN leg 1", Shown(S))
+            S.Form.MnuFindICAOnotInList.PerformClick()
+            Assert.Equal("N801PN leg 2", Shown(S))
+        End Using
+    End Sub
 End Class

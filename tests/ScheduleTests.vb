@@ -110,8 +110,11 @@ Public Class ScheduleTests
     <Fact>
     Public Sub MoveTheBglMovesItToTheAiFolder()
         Using S As New Session()
+            ' An earlier compile left the .Bgl in the working folder; loading the schedule offers
+            ' the move.
+            File.WriteAllText(Path.Combine(S.Work, "Scheds_Test.Bgl"), "")
             S.LoadSchedule()
-            S.Form.MnuCompile.PerformClick()
+            Assert.True(S.Form.MnuMoveBgl.Enabled)
             S.Form.MnuMoveBgl.PerformClick()
             Assert.False(File.Exists(Path.Combine(S.Work, "Scheds_Test.Bgl")))
             Assert.True(File.Exists(Path.Combine(S.Scenery, "Scheds_Test.Bgl")))

@@ -75,6 +75,8 @@ Public Class SetupTests
                                        D.LstAircraft.Items.Cast(Of ListViewItem)().First(Function(I) I.Text.StartsWith("Dash 8")).Selected = True
                                        Session.CallPrivate(D, "LstAircraft_Click", Nothing, EventArgs.Empty)
                                        D.CmbPkType.SelectedIndex = D.CmbPkType.Items.IndexOf("RAMP")
+                                       D.ChAuto.Checked = False
+                                       D.ChTg.Checked = True
                                        D.ButSaveToCfg.Enabled = True
                                        D.ButSaveToCfg.PerformClick()
                                        D.ButSave.PerformClick()
@@ -90,7 +92,8 @@ Public Class SetupTests
             Assert.DoesNotContain("GATE,RAMP", Text)
             Dim Saved As String() = File.ReadAllLines(Path.Combine(Session.Home, "AiSortAc.dat"))
             Assert.Equal(4, Saved.Length)
-            Assert.Equal("RAMP", Saved.Single(Function(L) L.StartsWith("Dash 8")).Split(","c)(10))
+            Dim Dash As String() = Saved.Single(Function(L) L.StartsWith("Dash 8")).Split(","c)
+            Assert.Equal({"RAMP", "no", "yes"}, {Dash(10), Dash(12), Dash(13)})
             ' The main window's aircraft list is filled from the file just saved.
             Assert.Equal(4, S.Form.CmbFsArcraft.Items.Count)
             Assert.True(S.Form.ConMAddNewAircraft.Enabled)
@@ -101,16 +104,25 @@ Public Class SetupTests
     Public Sub AircraftEditorOpensOnASavedAiSortAcDatAndRebuildRescans()
         Using S As New Session()
             Dim Opened, Rebuilt As String()
+            Dim LastSpan As String
             S.Dialogs.Answer(CType(Sub(F As Form)
                                        Dim D As FrmCreateAircraftTxt = CType(F, FrmCreateAircraftTxt)
                                        Opened = Titles(D)
+                                       ' fsx.cfg names no existing path, so the default airplanes
+                                       ' folder is scanned; the last aircraft scanned has no wing span.
+                                       File.WriteAllText(Path.Combine(S.SimCopy, "fsx.cfg"), "[MAIN]" & vbLf & "SimObjectPaths.0=SimObjects\NoSuchFolder" & vbLf)
+                                       D.MnuCreateAircraftTxt.PerformClick()
+                                       Dim Cfg As String = D.LstAircraft.Items(D.LstAircraft.Items.Count - 1).SubItems(14).Text
+                                       File.WriteAllLines(Cfg, File.ReadAllLines(Cfg).Where(Function(L) Not L.StartsWith("wing_span")))
                                        D.MnuCreateAircraftTxt.PerformClick()
                                        Rebuilt = Titles(D)
+                                       LastSpan = D.LstAircraft.Items(D.LstAircraft.Items.Count - 1).SubItems(21).Text
                                        D.SaveAsToolStripMenuItem.PerformClick()
                                    End Sub, Action(Of Form)))
             S.Form.MnuEditAisortAc_Dat.PerformClick()
             Assert.Equal(File.ReadAllLines(Path.Combine(Session.Data, "AiSortAc.dat")).Select(Function(L) L.Split(","c)(0)), Opened)
             Assert.Equal(4, Rebuilt.Length)
+            Assert.Equal(0, Val(LastSpan))
             Assert.Equal(4, File.ReadAllLines(Path.Combine(Session.Home, "AiSortAc.dat")).Length)
             Assert.Equal(4, S.Form.CmbFsArcraft.Items.Count)
         End Using
@@ -121,7 +133,10 @@ Public Class SetupTests
         Dim Names As String = Path.Combine(Session.Home, "AirportNames.txt")
         Dim Shipped As String = File.ReadAllText(Names)
         Try
-            Using S As New Session()
+            ' A start that builds the airport info, so that the rename builds it a second time in
+            ' one run.
+            Using S As New Session(Open:=False)
+                S.Open()
                 File.Delete(RestartMark)
                 S.Form.MnuEditAirportNames.PerformClick()
                 Session.CallPrivate(S.Form, "CmbAcio_GotFocus", Nothing, EventArgs.Empty)
@@ -130,9 +145,11 @@ Public Class SetupTests
                 S.Dialogs.Answer("Boise Airport")
                 S.Form.ConmEditThisAircraftName.PerformClick()
                 S.Form.ButOk.PerformClick()
-                Assert.Contains("KBOI,Boise Airport", File.ReadAllLines(Names))
-                Assert.Contains("KPDX,Portland Intl", File.ReadAllLines(Names))
-                Assert.Contains("Boise Airport", File.ReadAllLines(Path.Combine(Session.Home, "AirportDatA.txt")).Single(Function(L) L.StartsWith("KBOI,")))
+                ' Only KBOI's name changes; every airport keeps its own name.
+                Dim Renamed As String() = {"CYVR,Vancouver Intl", "KBOI,Boise Airport", "KGEG,Spokane Intl", "KPDX,Portland Intl", "KSEA,Seattle-Tacoma Intl"}
+                Assert.Equal(Renamed, File.ReadAllLines(Names))
+                Assert.Equal(Renamed, File.ReadAllLines(Path.Combine(Session.Home, "AirportDatA.txt")).Select(Function(L) L.Split(","c)(0) & "," & L.Split(","c)(8)))
+                Assert.Equal(1, S.Dialogs.Seen.Count)
                 AssertRestarted()
             End Using
         Finally

@@ -71,6 +71,13 @@ Public Class SortTests
             Assert.False(S.Form.ButFindNext.Enabled)
             Assert.Equal(0L, HOLD_LOOP)
             Assert.Equal(430, Val(SCEDS(1).DEP_TIME(1)))
+            ' Sorting again starts from the first plan: N801PN's second leg, moved to leave with
+            ' its first, is retimed too.
+            SCEDS(0).DEP_TIME(1) = SCEDS(0).DEP_TIME(0)
+            S.Form.MnuSort.PerformClick()
+            For Plan As Integer = 0 To 2
+                AssertFitsItsPeriod(Plan)
+            Next
         End Using
     End Sub
 

@@ -1,6 +1,13 @@
 ''' <summary>Job 1 (start) and job 17 (About).</summary>
 Public Class StartTests
 
+    ' Each ICAO of the ICAO box with the name at the same index of the name box.
+    Private Shared Function AirportPairs(ByVal S As Session) As String()
+        Return S.Form.CmbAcio.Items.Cast(Of String)().Select(Function(Icao, I) Icao & " " & CStr(S.Form.CmbAirportName.Items(I))).ToArray()
+    End Function
+
+    Private Shared ReadOnly Airports As String() = {"CYVR Vancouver Intl", "KBOI Boise Air Terminal", "KGEG Spokane Intl", "KPDX Portland Intl", "KSEA Seattle-Tacoma Intl"}
+
     <Fact>
     Public Sub StartReadsTheSavedFoldersAndFillsTheAircraftAndAirportLists()
         Using S As New Session(Open:=False)
@@ -13,12 +20,13 @@ Public Class StartTests
             Assert.Equal(4, NUM_AIRPORTS)
             Assert.Equal("Seattle-Tacoma Intl", AIR_PORTS.First(Function(A) A.icao = "KSEA").AP_NAME)
             Assert.True(File.Exists(Path.Combine(Session.Home, "AirportDatA.txt")))
-            ' The next start reads the airport cache, sorted by ICAO.
+            ' One item per airport in each box, sorted by ICAO, each name beside its own ICAO.
+            Assert.Equal(Airports, AirportPairs(S))
+            ' The next start reads the airport cache, which gives the same lists.
             File.WriteAllText(Path.Combine(S.Work, "AirportList.txt"), "")
             S.Restart()
             Assert.Equal(4, NUM_AIRPORTS)
-            Assert.Equal({"CYVR", "KBOI", "KGEG", "KPDX", "KSEA"}, S.Form.CmbAcio.Items.Cast(Of String)().ToArray())
-            Assert.Equal("Vancouver Intl", S.Form.CmbAirportName.Items(0))
+            Assert.Equal(Airports, AirportPairs(S))
         End Using
     End Sub
 

@@ -45,7 +45,6 @@ Public Class Session
     End Sub
 
     Public Sub Open()
-        ReDim AIRPORT_NAMES(30000)
         Form = Global.AiSort.My.MyProject.Forms.FrmAiSort
         Form.Show()
         Application.DoEvents()
