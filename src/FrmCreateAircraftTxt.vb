@@ -468,7 +468,6 @@ Partial Public Class FrmCreateAircraftTxt
 
         Ptr = -1
         Cntr = -1
-        Heavy = False
         Acc = -1
    
         Me.Cursor = Cursors.WaitCursor
@@ -513,6 +512,7 @@ Partial Public Class FrmCreateAircraftTxt
 
                 Ptr = -1
                 Key = ""
+                Heavy = False
 
 
                 ' Aircraft.cfg is preferred over sim.cfg, and a folder with neither file is
@@ -680,7 +680,7 @@ Partial Public Class FrmCreateAircraftTxt
                                 If Key = "Done" Then Exit Do
                                 Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "title", "Done")
                                 STRI(0) = RemoveApos(Key)
-                                Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "heavy", "")
+                                Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "atc_heavy", "")
                                 If RemoveComments(Key) = "1" Then Heavy = True
                                 If Heavy Then
                                     RwLen = "8000"
@@ -693,14 +693,14 @@ Partial Public Class FrmCreateAircraftTxt
                                 Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "atc_parking_types", "")
                                 STRI(10) = ChangeParkDelim(Key, False)
                                 Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "act_Runway_Types", "")
-                                If Key <> "" Then RwTyp = ChangeParkDelim(Key, False)
+                                STRI(8) = RwTyp
+                                If Key <> "" Then STRI(8) = ChangeParkDelim(Key, False)
 
                                 STRI(3) = Cruise
                                 STRI(4) = Altitude
                                 STRI(5) = Trim(Str(RunWayTyp))
                                 STRI(6) = Trim(Range)
                                 STRI(7) = MinRwLen
-                                STRI(8) = RwTyp
                                 STRI(9) = Trim(Str(LndngSpot))
                                 ' Defaults for new rows are IFR 50, Auto yes, T&G no and minRange
                                 ' 10. Column 19 keeps the fltsim index used when writing back.

@@ -65,6 +65,14 @@ Public Class SetupTests
         Using S As New Session(AircraftData:=False)
             Dim Scanned, Ascending, Descending As String()
             Dim Cfg As String = Path.Combine(S.SimCopy, "SimObjects", "Airplanes", "Dash8_Q400", "Aircraft.cfg")
+            ' A heavy 747 in the folder that fsx.cfg names first, so that it is scanned before the
+            ' others; the 737's first variant names its own runway types, its second none.
+            Dim Heavy As String = Path.Combine(S.SimCopy, "SimObjects", "Heavy", "B747_400")
+            Directory.CreateDirectory(Heavy)
+            File.WriteAllText(Path.Combine(Heavy, "Aircraft.cfg"), "[fltsim.0]" & vbLf & "title=Boeing 747-400 Heavy" & vbLf & "atc_heavy=1" & vbLf & "[GeneralEngineData]" & vbLf & "engine_type=1" & vbLf)
+            File.WriteAllText(Path.Combine(S.SimCopy, "fsx.cfg"), "[MAIN]" & vbLf & "SimObjectPaths.0=SimObjects\Heavy" & vbLf & "SimObjectPaths.1=SimObjects\Airplanes" & vbLf)
+            Dim Jet As String = Path.Combine(S.SimCopy, "SimObjects", "Airplanes", "B737_800", "Aircraft.cfg")
+            File.WriteAllText(Jet, File.ReadAllText(Jet).Replace("atc_heavy=0", "atc_heavy=0" & vbLf & "act_Runway_Types=HARD,SOFT"))
             S.Dialogs.Answer(CType(Sub(F As Form)
                                        Dim D As FrmCreateAircraftTxt = CType(F, FrmCreateAircraftTxt)
                                        Scanned = Titles(D)
@@ -82,8 +90,8 @@ Public Class SetupTests
                                        D.ButSave.PerformClick()
                                    End Sub, Action(Of Form)))
             S.Form.MnuEditAisortAc_Dat.PerformClick()
-            Assert.Equal(4, Scanned.Length)
-            Assert.Equal({"Boeing 737-800 Cascade Air", "Boeing 737-800 Pacific Northwest", "Cessna 208 Caravan Island Freight", "Dash 8 Q400 Cascade Air"}, Ascending)
+            Assert.Equal(5, Scanned.Length)
+            Assert.Equal({"Boeing 737-800 Cascade Air", "Boeing 737-800 Pacific Northwest", "Boeing 747-400 Heavy", "Cessna 208 Caravan Island Freight", "Dash 8 Q400 Cascade Air"}, Ascending)
             Assert.Equal(Ascending.Reverse(), Descending)
             ' The edit lands in the variant's own section of the cfg, which keeps its CRLF lines.
             Dim Text As String = File.ReadAllText(Cfg)
@@ -91,11 +99,15 @@ Public Class SetupTests
             Assert.Contains("atc_parking_types=RAMP" & vbCrLf, Text)
             Assert.DoesNotContain("GATE,RAMP", Text)
             Dim Saved As String() = File.ReadAllLines(Path.Combine(Session.Home, "AiSortAc.dat"))
-            Assert.Equal(4, Saved.Length)
+            Assert.Equal(5, Saved.Length)
             Dim Dash As String() = Saved.Single(Function(L) L.StartsWith("Dash 8")).Split(","c)
             Assert.Equal({"RAMP", "no", "yes"}, {Dash(10), Dash(12), Dash(13)})
+            ' Min runway and runway types: only the 747 is heavy, and a variant that names no runway
+            ' types has its engine type's default.
+            Assert.Equal({"Boeing 737-800 Cascade Air 4500 HARD", "Boeing 737-800 Pacific Northwest 4500 HARD|SOFT", "Boeing 747-400 Heavy 8000 HARD", "Cessna 208 Caravan Island Freight 1500 HARD|SOFT", "Dash 8 Q400 Cascade Air 1500 HARD|SOFT"},
+                         Saved.Select(Function(L) L.Split(","c)).Select(Function(F) F(0) & " " & Trim(F(7)) & " " & F(8)).OrderBy(Function(L) L))
             ' The main window's aircraft list is filled from the file just saved.
-            Assert.Equal(4, S.Form.CmbFsArcraft.Items.Count)
+            Assert.Equal(5, S.Form.CmbFsArcraft.Items.Count)
             Assert.True(S.Form.ConMAddNewAircraft.Enabled)
         End Using
     End Sub
