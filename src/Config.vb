@@ -98,8 +98,10 @@ Module Config
             Else
                 RetVal += New String(" "c, Len(RetVal))
             End If
-            RetChars = GetPrivateProfileString(Section, Key, DefaultValue, RetVal, sBuf, CONFIG_FILE)
-        Loop While RetChars = RetVal.Length - 2
+            ' A value that does not fit comes back cut to the buffer's size less one, so the buffer
+            ' doubles until it fits.
+            RetChars = GetPrivateProfileString(Section, Key, DefaultValue, RetVal, Len(RetVal), CONFIG_FILE)
+        Loop While RetChars = RetVal.Length - 1
 
         RetVal = RetVal.Substring(0, RetChars)
         ' A key that exists with an empty value also returns DefaultValue.

@@ -104,7 +104,7 @@ Partial Public Class FrmAiSort
                 ' 2 empty.
                 CmbFsArcraft.Items.Add(STRI(0) & " , " & STRI(2))
             Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
-                MsgBox(ex, MsgBoxStyle.OkOnly, "Error Loading AIsortAc.dat. Please try rebuilding the file from Settup\Create Aircraft")
+                MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error Loading AIsortAc.dat. Please try rebuilding the file from Settup\Create Aircraft")
                 End
             End Try
         Loop
@@ -112,9 +112,8 @@ Partial Public Class FrmAiSort
         Tfp.Close()
         Tfp.Dispose()
         CmbFsArcraft.EndUpdate()
-        ' This needs at least one record. With an empty file there is no item 0 and setting the
-        ' index throws.
-        CmbFsArcraft.SelectedIndex = 0
+        ' An empty file leaves no item 0 to select.
+        If INDX > 0 Then CmbFsArcraft.SelectedIndex = 0
         Me.Cursor = Cursors.Default
         ConMAddNewAircraft.Enabled = True
     End Sub

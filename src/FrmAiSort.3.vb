@@ -79,6 +79,8 @@ Partial Public Class FrmAiSort
                                 CmbSCedPlan.Items.Add(SFtemp(0) & "," & SFtemp(1) & "," & SFtemp(2) & "," & SFtemp(3) & "," & SFtemp(4))
                             End If
                         Catch ex
+                            ' A line the parser cannot read is named by its own text.
+                            If SFtemp Is Nothing OrElse TypeOf ex Is FileIO.MalformedLineException Then SFtemp = {jstream.ErrorLine}
                             MsgBox(SFtemp(0) & " has Caused an Error in Reading" & TT_AIRCRAFT_FILE_NAME)
                         End Try
                     End While
@@ -178,9 +180,10 @@ Partial Public Class FrmAiSort
                 Do While (jstream.EndOfData = False)
                     'reset current plan for each scenario....
                     X = -1
+                    CNT = -1
                     Application.DoEvents()
-                    NEW_ARRAY = jstream.ReadFields
                     Try
+                        NEW_ARRAY = jstream.ReadFields
                         ' Lines whose first field contains "//" or starts with ";" are skipped as
                         ' comments.
                         If InStr(Trim(NEW_ARRAY(0)), "//") = 0 Then
@@ -237,8 +240,9 @@ Partial Public Class FrmAiSort
                             End If
                         End If
                     Catch ex
-                        ' Reading stops at the first bad line. Rows already added stay in the
-                        ' list.
+                        ' Reading stops at the first bad line, which a line the parser cannot read
+                        ' names by its own text. Rows already added stay in the list.
+                        If NEW_ARRAY Is Nothing OrElse TypeOf ex Is FileIO.MalformedLineException Then NEW_ARRAY = {jstream.ErrorLine}
                         MsgBox("( " & NEW_ARRAY(0) & " ) is causing an error in " & TT_PLANS_FILE_NAME, , "Loading Aborted")
                         Exit Do
                     End Try

@@ -25,8 +25,8 @@ Partial Public Class FrmAiSort
         Dim CRUISE_SPEED As Integer
         Dim FLIGHT_TIME As Long
 
-        ' Jump skips reading the aircraft file and the schedule file check, and ARR_SIZE keeps its
-        ' initial 0, so NUM_AIRCRAFT becomes 0 and only AIRCRAFT(0) is searched for cruise speeds.
+        ' Jump skips reading the aircraft file and the schedule file check, and keeps the aircraft
+        ' already loaded for the cruise speeds.
         If Jump = True Then GoTo SKIP_AIRPLANES
 
         Me.Cursor = Cursors.WaitCursor
@@ -37,6 +37,10 @@ Partial Public Class FrmAiSort
         ' file name, so "ABCDEFGrest.txt" pairs with "AcTyps_rest.txt".
         FSX_AIRPLANES_FILE_NAME = "AcTyps_" & Mid(FSX_SCEDS_FILE_NAME, 8)
         If ReportFileStatus(FSX_TRAFFIC_FOLDER & "/" & FSX_SCEDS_FILE_NAME) <> "yes" Then GoTo SKIP_LOAD
+        If ReportFileStatus(FSX_TRAFFIC_FOLDER & "/" & FSX_AIRPLANES_FILE_NAME) <> "yes" Then
+            MsgBox("Can't find " & FSX_TRAFFIC_FOLDER & "\" & FSX_AIRPLANES_FILE_NAME, , "Loading Aborted")
+            Exit Sub
+        End If
 
 
         LblNote.ForeColor = Color.Green
@@ -90,13 +94,15 @@ SKIP_AIRPLANES:
 
         ' NUM_AIRCRAFT, like NUM_SCEDS and NUM_LEGS, is the last index, not a count, and is -1
         ' when the aircraft file is empty.
-        NUM_AIRCRAFT = ARR_SIZE
+        If Jump = False Then NUM_AIRCRAFT = ARR_SIZE
 
         Dim MyReader As FileIO.TextFieldParser
         MyReader = My.Computer.FileSystem.OpenTextFieldParser(FSX_TRAFFIC_FOLDER & "\" & FSX_SCEDS_FILE_NAME)
         MyReader.Delimiters = New String() {","}
 
         ARR_SIZE = -1
+        ' An empty schedule file leaves no plans, not those of the file loaded before.
+        NUM_SCEDS = -1
         While Not MyReader.EndOfData
 
             Try
@@ -239,7 +245,9 @@ SKIP_AIRPLANES:
 
             Catch ex As Exception
                 ' Any bad record sets NUM_SCEDS to -1, so schedules already read stay in SCEDS but
-                ' are treated as not loaded.
+                ' are treated as not loaded. A line the parser cannot read, or the end of the file
+                ' before a plan's "}", is named by the parser's own text.
+                If STRI Is Nothing OrElse TypeOf ex Is MalformedLineException Then STRI = {MyReader.ErrorLine}
                 MsgBox("( " & STRI(0) & " ) is causing an error in " & FSX_SCEDS_FILE_NAME, , "Loading Aborted")
                 NUM_SCEDS = -1
                 LblNote.Text = ""
@@ -526,8 +534,9 @@ Skip:
 
             End If 'DO RAMPS
 
-            ' "CARGO" also matches "MIL_CARGO", so a MIL_CARGO aircraft gets both cargo lines.
-            If InStr(AC_PARKINGTYPE, "CARGO") <> 0 Then
+            ' "CARGO" is looked for with "MIL_CARGO" taken out, so a MIL_CARGO aircraft gets only
+            ' the military cargo line.
+            If InStr(Replace(AC_PARKINGTYPE, "MIL_CARGO", "", , , CompareMethod.Text), "CARGO") <> 0 Then
 
                 q = " or|"
 

@@ -39,9 +39,11 @@ Partial Public Class FrmAiSort
                         End If
                     Next
 
-                Catch
+                Catch ex As Exception
 
-                    ' A bad row is reported and the scan carries on with the next row.
+                    ' A bad row is reported and the scan carries on with the next row; a row the parser
+                    ' cannot read is named by its own text.
+                    If HldFields Is Nothing OrElse TypeOf ex Is FileIO.MalformedLineException Then HldFields = {.ErrorLine}
                     MsgBox("( " & HldFields(0) & " ) is causing an error in " & FSX_AIRPLANES_FILE_NAME, MsgBoxStyle.OkOnly, "file Error")
                 End Try
             Loop
@@ -65,12 +67,12 @@ ACair:
                                     ' A non-numeric length fails this conversion and lands in the
                                     ' Catch below.
                                     HldLen = HldFields(1)
-                                    ' Keeps the longest runway seen, while the runway type is
+                                    ' Keeps the longest runway seen, while the airport's runway type is
                                     ' overwritten, so the last RUNWAY row's type wins.
                                     If Val(HldLen) > Val(AP_RWLEN) Then
                                         AP_RWLEN = HldLen
                                     End If
-                                    AC_RWTYPE = HldFields(3)
+                                    AP_RWTYPE = HldFields(3)
                                     GoTo AirP
                                 ElseIf Trim(parserStr) = "}" Then
                                     ' A closing brace ends this airport's block, so later airports
@@ -135,11 +137,11 @@ Way:
         End If
         MnuFile.Enabled = False
         Application.DoEvents()
-        ' The name must contain a dot. With no dot, InStr gives 0 and Mid gets a length of -1. For
-        ' example, "Sched.txt" gives "Sched", so the output is Sched.Bgl and the stats go to
-        ' Stats_Sched.
+        ' The name is cut at its first dot, and a name without one is taken whole. For example,
+        ' "Sched.txt" gives "Sched", so the output is Sched.Bgl and the stats go to Stats_Sched.
         Dim aPath As String = FSX_SCEDS_FILE_NAME
         Dim ATool As VariantType = InStr(aPath, ".", CompareMethod.Text)
+        If ATool = 0 Then ATool = Len(aPath) + 1
         Dim Newone As String = Mid(aPath, 1, ATool - 1)
         Dim HldAirP As String
         Dim HldSched As String
@@ -156,12 +158,13 @@ Way:
         STATS_DIR = FSX_TRAFFIC_FOLDER & "\Stats_" & Newone
         HldOutPut = " /Output=" & Newone & ".Bgl"
         BGL_SCEDS_FILE_NAME = Newone & ".Bgl"
-        HldLogs = " /Log=" & STATS_DIR & "\TDBB.Log"
+        ' The folder may hold spaces, so the paths in it are quoted.
+        HldLogs = " /Log=""" & STATS_DIR & "\TDBB.Log"""
         HldSched = " /Schedules=" & FSX_SCEDS_FILE_NAME
         HldAc = " /AircraftTypes=" & FSX_AIRPLANES_FILE_NAME
         HldAirP = " /Airports=" & FSXAIR_PORTS_LIST
         HLDCOU = " /countries=" & "countries_regions.csv"
-        hld211 = " /Statsdir=" & STATS_DIR
+        hld211 = " /Statsdir=""" & STATS_DIR & """"
         HldAutoScehd = " /Autoschedule=" & AUTO_SCHED
         HldMove = HldAirP & HldAc & HLDCOU & HldSched & HldLogs & hld211 & HldAutoScehd & HldOutPut
         Application.DoEvents()
@@ -266,8 +269,9 @@ Way:
                 & AIRCRAFT(A).PARKING_TYPES & "," & AIRCRAFT(A).IFR_PERCENT & "," & AIRCRAFT(A).AUT_ROUTE & "," & AIRCRAFT(A).TOUCH_AND_GO)
             Next
             FileClose()
-        Catch ex As FileIO.MalformedLineException 'Trap The error
-            MsgBox(ex, MsgBoxStyle.OkOnly, "Error Saving files") 'Message to the user.
+        Catch ex As Exception 'Trap The error
+            FileClose()
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error Saving files") 'Message to the user.
         End Try
         Application.DoEvents()
         Prog1(0, 1)

@@ -21,10 +21,6 @@ Partial Public Class FrmAiSort
         Dim z As Boolean
         Dim Cstring As String
         Dim h As Integer
-        ' Mid is 1-based, so this skips the folder plus its backslash. With folder "C:\T" (4
-        ' chars), X1 = 6 and "C:\T\Scheds_A.txt" gives "Scheds_A.txt". This is only right when the
-        ' chosen file lies directly in FSX_TRAFFIC_FOLDER.
-        Dim X1 As Integer = Len(FSX_TRAFFIC_FOLDER) + 2
         Dim i As Long
 
         If TT_FLAG = True Then 'user importing Tt schedule
@@ -52,7 +48,8 @@ Partial Public Class FrmAiSort
                 Return
             End If
 
-            FSX_SCEDS_FILE_NAME = RemoveSpace(Mid(FldlgSave.FileName, X1))
+            ' Only the chosen name is kept; the files are written to FSX_TRAFFIC_FOLDER.
+            FSX_SCEDS_FILE_NAME = RemoveSpace(Path.GetFileName(FldlgSave.FileName))
             FldlgSave.Dispose()
 
         Else  'user saving Scheds file from drop down menu
@@ -63,7 +60,7 @@ Partial Public Class FrmAiSort
             FldlgSave.Title = "Save New Scheds File"
             drs = FldlgSave.ShowDialog()
 
-            FSX_SCEDS_FILE_NAME = RemoveSpace(Mid(FldlgSave.FileName, X1))
+            FSX_SCEDS_FILE_NAME = RemoveSpace(Path.GetFileName(FldlgSave.FileName))
 
             If drs = Windows.Forms.DialogResult.Cancel Then
                 FldlgSave.Dispose()
@@ -436,6 +433,8 @@ Partial Public Class FrmAiSort
             Catch ex As Exception
                 ' ErrorLine holds the text of the line the parser could not read.
                 MsgBox("Check for extra Quote Chars in " & .ErrorLine, , "Read Error")
+                .Close()
+                .Dispose()
                 Cursor = Cursors.Default
                 EDIT_MODE = "New"
                 CancelButton.PerformClick()
@@ -489,8 +488,9 @@ Partial Public Class FrmAiSort
 
         LoadSceds(False)
         ' The file name is cut at its first dot: "Scheds_A.txt" gives "Scheds_A.Bgl". A name with
-        ' no dot makes b = 0, and Mid then throws on the negative length.
+        ' no dot is taken whole.
         b = InStr(FSX_SCEDS_FILE_NAME, ".", CompareMethod.Text)
+        If b = 0 Then b = Len(FSX_SCEDS_FILE_NAME) + 1
         BGL_SCEDS_FILE_NAME = Mid(FSX_SCEDS_FILE_NAME, 1, b - 1) & ".Bgl"
 
         If ReportFileStatus(FSX_TRAFFIC_FOLDER & "\" & BGL_SCEDS_FILE_NAME) = "yes" Then MnuMoveBgl.Enabled = True Else MnuMoveBgl.Enabled = False

@@ -18,8 +18,9 @@ Partial Public Class FrmAiSort
         Catch ex As Exception
         End Try
         Try
-            ' After this rename the list exists only as .TDB until the rewrite creates it again.
-            My.Computer.FileSystem.RenameFile(FSX_TRAFFIC_FOLDER & "/" & FSXAIR_PORTS_LIST, (FSXAIR_PORTS_LIST & ".TDB"))
+            ' After this rename the list exists only as .TDB until the rewrite creates it again. A .TDB
+            ' left by an earlier run is replaced.
+            My.Computer.FileSystem.MoveFile(FSX_TRAFFIC_FOLDER & "/" & FSXAIR_PORTS_LIST, FSX_TRAFFIC_FOLDER & "/" & FSXAIR_PORTS_LIST & ".TDB", True)
         Catch
         End Try
         System.Windows.Forms.Application.DoEvents()
@@ -52,6 +53,8 @@ Partial Public Class FrmAiSort
             FileClose(1)
             FileClose(2)
         Catch
+            FileClose(1, 2)
+            Cursor = Cursors.Default
             MsgBox("Error: Failed to add Extra Parking to airportsList Please Exit TBDDshell And Rename" & FSX_TRAFFIC_FOLDER & "/" & FSXAIR_PORTS_LIST & ".TDB to " & FSX_TRAFFIC_FOLDER & "/" & FSXAIR_PORTS_LIST & ".txt" & vbCr & " Fault In the Airports List is the Posible cause for this error")
             Exit Sub
         End Try
@@ -142,7 +145,8 @@ Partial Public Class FrmAiSort
             For I As Long = 0 To CmbAcio.Items.Count - 1
                 ' Codes and names are written pair by pair by index, so both lists must keep the
                 ' same count and order.
-                PrintLine(2, CmbAcio.Items(I) & "," & CmbAirportName.Items(I))
+                ' A name holding a comma is quoted, so that it reads back whole.
+                PrintLine(2, CmbAcio.Items(I) & "," & If(InStr(CmbAirportName.Items(I), ",") <> 0, """" & CmbAirportName.Items(I) & """", CmbAirportName.Items(I)))
             Next
         Catch
             MsgBox("failed to save " & HOME_DIR & "/AirportNames.txt", , "File Error")
@@ -192,7 +196,7 @@ Partial Public Class FrmAiSort
 
             Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
                 ' A malformed row is reported and skipped; reading continues with the next row.
-                MsgBox(ex, , "Error Rebuilding Aircraft Data")
+                MsgBox(ex.Message, , "Error Rebuilding Aircraft Data")
             End Try
         Loop
         LblNote.ForeColor = Color.Blue

@@ -74,7 +74,7 @@ Partial Public Class FrmCreateAircraftTxt
 
         End If
 
-        If LstAircraft.Items.Count > 0 Then
+        If LstAircraft.Items.Count > SelIndex Then
             LstAircraft.EnsureVisible(SelIndex)
         End If
 
@@ -83,9 +83,11 @@ Partial Public Class FrmCreateAircraftTxt
     Private Sub MnuCreateAircraftTxt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnuCreateAircraftTxt.Click
         FillLstFromCfgs()
         LstAircraft.Focus()
-        ' Requires SelIndex to be below the new row count.
-        LstAircraft.Items(SelIndex).Selected = True
-        LstAircraft.Items(SelIndex).Focused = True
+        ' The row selected before is selected again when the new rows still reach it.
+        If LstAircraft.Items.Count > SelIndex Then
+            LstAircraft.Items(SelIndex).Selected = True
+            LstAircraft.Items(SelIndex).Focused = True
+        End If
     End Sub
 
 
@@ -144,6 +146,8 @@ Partial Public Class FrmCreateAircraftTxt
                 CmbPkType.SelectedIndex = -1
                 If Idx = "" Then
                     CmbPkType.BackColor = Color.Red
+                Else
+                    CmbPkType.BackColor = B_COLOR
                 End If
                 CmbPkType.Text = Idx
             Else
@@ -246,6 +250,8 @@ Partial Public Class FrmCreateAircraftTxt
                 CmbPkType.SelectedIndex = -1
                 If Idx = "" Then
                     CmbPkType.BackColor = Color.Red
+                Else
+                    CmbPkType.BackColor = B_COLOR
                 End If
                 CmbPkType.Text = Idx
             Else
@@ -318,7 +324,8 @@ Partial Public Class FrmCreateAircraftTxt
         If Maxrng = False Then
             ' Split on a string ending in "\" leaves an empty last slot, and the new label
             ' overwrites it. For example, "a\b\" gives {"a","b",""}, so index 2 receives "nService
-            ' Ceiling".
+            ' Ceiling". Without that empty slot the label goes after the last entry.
+            If Performance(Ptr) <> "" Then Ptr = Ptr + 1
             ReDim Preserve Performance(Ptr + 2)
             Performance(Ptr) = "nService Ceiling"
             Ptr = Ptr + 1
@@ -735,7 +742,7 @@ Partial Public Class FrmCreateAircraftTxt
 
         Prog1(0, 0)
         Me.Cursor = Cursors.Default
-        If LstAircraft.Items.Count > 0 Then
+        If LstAircraft.Items.Count > SelIndex Then
             LstAircraft.EnsureVisible(SelIndex)
             LstAircraft.FocusedItem = Lvalue
         End If

@@ -47,6 +47,7 @@ Public Class FrmCreateAutoFps
         ' so far, and GoTo l1 skips the new-country step once a match is found.
         For i = 0 To NUM_AIRPORTS 'Loop Through the aiports UDT and Add a new Airport the correct country node
             FrmAiSort.Prog1(NUM_AIRPORTS, i) 'update the progressbar
+            If Fcancel Then Exit For ' Cancel closed the form, so loading stops here
             For Each NodeObj In TvAirports.Nodes ' Loop through the Nodes to find the correct Country
                 Application.DoEvents()
                 ' Trim and Option Compare Text let countries that differ only in case or padding
@@ -169,14 +170,8 @@ l1:     Next i
         Dim w As DialogResult ' The result of the saveas dialog
         Dim LvwItem As ListViewItem ' To reference the checked items in the arcraft ListView
         Dim SU As String ' Variable for holdung the name of the saved txt containing the auto generated flightplans
-        Dim no As Integer ' Length of the chosen scedFile Minus the "Ai sched file folder"
         ReDim NN1(1)
         NumAirPorts = -1
-        ' Mid is 1-based, so starting at the folder length plus 2 skips the folder and its
-        ' backslash. For folder "C:\T" (length 4) and file "C:\T\Europe.txt", Mid from 6 gives
-        ' "Europe.txt". This only yields a plain name when the file is chosen directly inside
-        ' FSX_TRAFFIC_FOLDER.
-        no = Len(FSX_TRAFFIC_FOLDER) + 2
         ButCreatePlans.Enabled = False
         ButSelectAllAirports.Enabled = False
         ButSelectAllPlanes.Enabled = False
@@ -202,7 +197,8 @@ l1:     Next i
         DlgAutoSaveas.InitialDirectory = ModAiSort.FSX_TRAFFIC_FOLDER
         DlgAutoSaveas.OverwritePrompt = True
         w = DlgAutoSaveas.ShowDialog() 'Get User supplied fle name for the auto gnerated flightplans txt
-        ModAiSort.FSX_SCEDS_FILE_NAME = RemoveSpace(Mid(DlgAutoSaveas.FileName, no))
+        ' Only the chosen name is kept; the files are written to FSX_TRAFFIC_FOLDER.
+        ModAiSort.FSX_SCEDS_FILE_NAME = RemoveSpace(IO.Path.GetFileName(DlgAutoSaveas.FileName))
 
 
         If w = Windows.Forms.DialogResult.Cancel Then
@@ -329,6 +325,8 @@ l1:     Next i
                 MsgBox(MyReader.ErrorLine)
             End Try
         Loop
+        MyReader.Close()
+        MyReader.Dispose()
         ModAiSort.FSX_AIRPLANES_FILE_NAME = "AcTyps_" & Mid(FSX_SCEDS_FILE_NAME, 8)
         Application.DoEvents()
         Dim ulw As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(ModAiSort.FSX_TRAFFIC_FOLDER & "\" & FSX_AIRPLANES_FILE_NAME, False)
@@ -419,8 +417,9 @@ j:
         Dim PAC As String : PAC = ModAiSort.FSX_SCEDS_FILE_NAME
         ' D is the position of the first "." in the schedule name, and A is everything before it.
         ' For example, "Scheds_Europe.txt" gives D = 14 and A = "Scheds_Europe". A name without a
-        ' dot gives Mid a length of -1, which it rejects with an ArgumentException.
+        ' dot is taken whole.
         Dim D As VariantType : D = InStr(PAC, ".")
+        If D = 0 Then D = Len(PAC) + 1
         Dim A As String : A = Mid(PAC, 1, D - 1)
         ' The aircraft-type, airport and country arguments are bare file names, so they are meant
         ' to be found in the working directory set here.
@@ -428,20 +427,21 @@ j:
         ModAiSort.STATS_DIR = ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "Stats_" & A
         Dim RR As String : RR = " /Output=" & A & ".Bgl"
         ModAiSort.BGL_SCEDS_FILE_NAME = A & ".Bgl"
-        Dim ABC As String : ABC = " /Log=" & ModAiSort.STATS_DIR & "\TDBB.Log"
+        ' The folder may hold spaces, so the paths in it are quoted.
+        Dim ABC As String : ABC = " /Log=""" & ModAiSort.STATS_DIR & "\TDBB.Log"""
         Dim DFF As String : DFF = " /Schedules="
 
         Dim ECF As String : ECF = " /AircraftTypes=" & ModAiSort.FSX_AIRPLANES_FILE_NAME
         Dim AIR As String : AIR = " /Airports=" & "AutoAps.txt"
         Dim CB As String : CB = " /countries=" & "countries_regions.csv"
-        Dim wee As String : wee = " /Statsdir=" & ModAiSort.STATS_DIR
+        Dim wee As String : wee = " /Statsdir=""" & ModAiSort.STATS_DIR & """"
         Dim CCC As String : CCC = " /Autoschedule=yes"
         Dim Xd As String : Xd = AIR & ECF & CB & ABC & wee & CCC & RR
         Dim NNZ As String
         Application.DoEvents()
         ' With A = "Scheds_Europe", the command is the builder in the traffic folder followed by "
         ' /Airports=AutoAps.txt /AircraftTypes=AcTyps_Europe.txt /countries=countries_regions.csv
-        ' /Log=<folder>\Stats_Scheds_Europe\TDBB.Log /Statsdir=<folder>\Stats_Scheds_Europe
+        ' /Log="<folder>\Stats_Scheds_Europe\TDBB.Log" /Statsdir="<folder>\Stats_Scheds_Europe"
         ' /Autoschedule=yes /Output=Scheds_Europe.Bgl".
         NNZ = ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "TrafficDatabaseBuilder" & Xd
         Try

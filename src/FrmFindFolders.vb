@@ -130,6 +130,11 @@ Public Class FrmFindFolders
         Me.Close()
     End Sub
 
+    ' Closing the window in any other way also ends the wait in FrmFindFolders_Load.
+    Private Sub FrmFindFolders_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
+        CARRY_ON = True
+    End Sub
+
     Private Sub TxTWorkingFile_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxTWorkingFile.TextChanged
         If ReportFolderStatus(TxTWorkingFile.Text) = "yes" Then
             C1 = True
@@ -229,7 +234,7 @@ Public Class FrmFindFolders
         End If
         'Carry out a test for AirportList.txt
         If ReportFileStatus(FSX_TRAFFIC_FOLDER & "\AirportList.txt") = "no" Then
-            fre = MsgBox("AirportsList.txt is not present in the Working Folder " & vbCr & "Please run Flight Simulator and use the menu [Tools\Traffic Toolbox\Dump Airports List] and create a file called (AirportsList.txt) in " & FSX_TRAFFIC_FOLDER & " Then restart Aisort.")
+            fre = MsgBox("AirportList.txt is not present in the Working Folder " & vbCr & "Please run Flight Simulator and use the menu [Tools\Traffic Toolbox\Dump Airports List] and create a file called (AirportList.txt) in " & FSX_TRAFFIC_FOLDER & " Then restart Aisort.")
         Else
             Cursor = Cursors.WaitCursor
             ButFoldersOk.Enabled = False
@@ -287,8 +292,8 @@ Public Class FrmFindFolders
         l = Len(s)
         Try
             ' Under Option Compare Text this matches "\Scenery" in any case, e.g. "D:\AI\Scenery"
-            ' (length 13) gives Mid(s, 6, 8) = "\Scenery" and nothing is appended.
-            If Mid(s, l - 7, 8) <> "\scenery" Then
+            ' ends in "\Scenery" and nothing is appended; a shorter path such as "D:\" gets it.
+            If Strings.Right(s, 8) <> "\scenery" Then
                 s = s & "\Scenery"
             End If
         Catch

@@ -12,13 +12,14 @@ Imports System.Security.Principal
 Module ModAiSort
 
     ''' <summary>
-    ''' Busy-waits without yielding, so the form does not repaint until DateDiff exceeds lSeconds.
+    ''' Waits without handling events, so the form does not repaint until DateDiff exceeds
+    ''' lSeconds. The clock is read with its date, so a wait across midnight ends as well.
     ''' </summary>
     Public Sub Pause(ByRef lSeconds As Integer)
         Dim tStart As DateTime
-        tStart = TimeOfDay
-        Do Until DateDiff(DateInterval.Second, tStart, TimeOfDay) > lSeconds
-
+        tStart = Now
+        Do Until DateDiff(DateInterval.Second, tStart, Now) > lSeconds
+            Threading.Thread.Sleep(50)
         Loop
     End Sub
 
@@ -111,7 +112,7 @@ Module ModAiSort
     Public OS_SYSTEM As String
     Public FSX_CFG As String
     Public DECIMAL_PLACE As String
-    <DllImport("kernel32", EntryPoint:="GetLocaleInfoA", SetLastError:=True, CharSet:=CharSet.Ansi, ExactSpelling:=True)> Public Function GetLocaleInfo(ByVal Locale As Long, ByVal LCType As Long, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpLCData As String, ByVal cchData As Long) As Long
+    <DllImport("kernel32", EntryPoint:="GetLocaleInfoA", SetLastError:=True, CharSet:=CharSet.Ansi, ExactSpelling:=True)> Public Function GetLocaleInfo(ByVal Locale As Integer, ByVal LCType As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpLCData As String, ByVal cchData As Integer) As Integer
     End Function
 
     ' The strings go as plain ANSI pointers, so that Nothing passes as a null pointer.
@@ -1127,17 +1128,20 @@ Module ModAiSort
                     AIRPORT_NAMES(NAME_CRSR).NAME_S = currentRow(1)
                 Loop
             Catch ex As Exception
-                MsgBox(oReader.ErrorLine)
+                ' A file that cannot be opened leaves no reader, and its own error is shown.
+                MsgBox(If(oReader Is Nothing, ex.Message, oReader.ErrorLine))
             End Try
 
-            oReader.Close()
-            oReader.Dispose()
+            oReader?.Close()
+            oReader?.Dispose()
             Try
                 oReader1 = My.Computer.FileSystem.OpenTextFieldParser(FSX_TRAFFIC_FOLDER + "\AirportList.txt")
                 oReader1.Delimiters = New String() {","}
                 While Not oReader1.EndOfData
                     currentRow = oReader1.ReadFields()
-                    If CType(currentRow, String()).Count > 6 Then
+                    ' An airport row has eight fields; its RUNWAY and PARKING rows, and any other
+                    ' short row, are passed over.
+                    If CType(currentRow, String()).Count > 7 Then
 
                         temp = temp + 1
                         FrmAiSort.Prog1(27000, temp)
@@ -1161,15 +1165,15 @@ Module ModAiSort
                             End If
 
                         Next
+                        If AIR_PORTS(temp).AP_NAME = "" Then AIR_PORTS(temp).AP_NAME = " "
                     End If
-                    If AIR_PORTS(temp).AP_NAME = "" Then AIR_PORTS(temp).AP_NAME = " "
                 End While
             Catch ex As Exception
-                MsgBox(oReader1.ErrorLine)
+                MsgBox(If(oReader1 Is Nothing, ex.Message, oReader1.ErrorLine))
             End Try
             NUM_AIRPORTS = temp
-            oReader1.Close()
-            oReader1.Dispose()
+            oReader1?.Close()
+            oReader1?.Dispose()
 
             ' Frees the large names table once every airport has its name.
             ReDim AIRPORT_NAMES(0)
@@ -1183,7 +1187,8 @@ Module ModAiSort
                 ' Str and Val both use "." for decimals whatever the locale, so the cache reads
                 ' back the same on any system. Val ignores the leading space Str puts before
                 ' positive numbers.
-                inFile.WriteLine(AIR_PORTS(temp).icao + "," + Str(AIR_PORTS(temp).LAT) + "," + Str(AIR_PORTS(temp).LON) + "," + Str(AIR_PORTS(temp).Alt) + "," + AIR_PORTS(temp).AIRSP + "," & AIR_PORTS(temp).NACT & "," + Str(AIR_PORTS(temp).TSCL) + "," + AIR_PORTS(temp).COUNTRY + "," + AIR_PORTS(temp).AP_NAME)
+                ' A name holding a comma is quoted, as it was in AirportNames.txt.
+                inFile.WriteLine(AIR_PORTS(temp).icao + "," + Str(AIR_PORTS(temp).LAT) + "," + Str(AIR_PORTS(temp).LON) + "," + Str(AIR_PORTS(temp).Alt) + "," + AIR_PORTS(temp).AIRSP + "," & AIR_PORTS(temp).NACT & "," + Str(AIR_PORTS(temp).TSCL) + "," + AIR_PORTS(temp).COUNTRY + "," + If(InStr(AIR_PORTS(temp).AP_NAME, ",") <> 0, """" + AIR_PORTS(temp).AP_NAME + """", AIR_PORTS(temp).AP_NAME))
                 ' Both combo boxes get one item per airport in the same order, so an index in one
                 ' names the same entry in the other.
                 FrmAiSort.CmbAcio.Items.Add(AIR_PORTS(temp).icao)
@@ -1510,7 +1515,7 @@ Module ModAiSort
         Dim strPath As String = CStr(GetLocalMachineSettings("Microsoft", "\Microsoft Games\flight simulator\10.0", "setupPath"))
         lPos = Len(strPath)
         If lPos > 0 AndAlso Mid(strPath, lPos) = "\" Then
-            Mid(strPath, lPos, 1) = ""
+            strPath = Strings.Left(strPath, lPos - 1)
         End If
         If ReportFileStatus(strPath + "\fsx.exe") = "yes" Then
             GetFsXFolder = strPath
@@ -1518,7 +1523,7 @@ Module ModAiSort
             strPath = CStr(GetRegSettings("Microsoft", "\Microsoft Games\flight simulator\10.0", "AppPath"))
             lPos = Len(strPath)
             If lPos > 0 AndAlso Mid(strPath, lPos) = "\" Then
-                Mid(strPath, lPos, 1) = ""
+                strPath = Strings.Left(strPath, lPos - 1)
             End If
             If ReportFileStatus(strPath + "\fsx.exe") = "yes" Then
                 GetFsXFolder = strPath
@@ -1544,7 +1549,7 @@ Module ModAiSort
         Dim strPath As String = CStr(GetLocalMachineSettings("Microsoft", "\Microsoft Games\flight simulator\flight simulator SDK", "setupPath"))
         lPos = Len(strPath)
         If lPos > 0 AndAlso Mid(strPath, lPos) = "\" Then
-            Mid(strPath, lPos, 1) = ""
+            strPath = Strings.Left(strPath, lPos - 1)
         End If
         If ReportFileStatus(strPath + "\Environment Kit\Traffic Toolbox SDK\TrafficDatabaseBuilder.exe") = "yes" Then
             GetSdk = strPath
@@ -1575,6 +1580,8 @@ Module ModAiSort
                         Exit Function
                     End If
                 Catch ex As Exception
+                Finally
+                    reader.Close()
                 End Try
                 strPath = FSX_FOLDER + "\SDK"
                 GetSdk = strPath

@@ -369,7 +369,10 @@ Partial Public Class FrmAiSort
                 ConMCut.Enabled = True
                 ConMEdit.Enabled = True
                 ConDeleteLeg.Enabled = True
-                ConDeleteLeg.Enabled = True
+                ' Add New and the menus, which the cut locked, are given back.
+                ConMAddNew.Enabled = True
+                ContextMenuStrip2.Enabled = True
+                ContextMenuStrip3.Enabled = True
 
             Case "" 'DONE DONT MESS WITH IT
                 EnableMenus()

@@ -18,7 +18,8 @@ Public Class AutoPlanTests
             For Each Airport As TreeNode In D.TvAirports.Nodes(1).Nodes
                 Airport.Checked = Airport.Text.StartsWith("KGEG") OrElse Airport.Text.StartsWith("KSEA")
             Next
-            S.Dialogs.Answer(Path.Combine(S.Work, "Scheds_Auto.txt"))
+            ' The name is chosen in another folder; the files go to the working folder.
+            S.Dialogs.Answer(Path.Combine(S.Scenery, "Scheds_Auto.txt"))
             D.ButCreatePlans.PerformClick()
             Assert.Equal({"0,Boeing 737-800 Pacific Northwest,460,5,410,10,2935,4500,HARD,17,GATE,50,yes,no"}, File.ReadAllLines(Path.Combine(S.Work, "AcTyps_Auto.txt")))
             Dim Airports As String() = File.ReadAllLines(Path.Combine(S.Work, "AutoAps.txt"))

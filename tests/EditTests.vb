@@ -115,6 +115,13 @@ Public Class EditTests
             ' The pasted 06:00 does not fall between its new neighbours, so it goes halfway.
             Assert.Equal({"10:00 KSEA", "14:00 KPDX", "16:00 KBOI", "18:00 KSEA"}, Icaos(S))
             Assert.Equal("Boise Air Terminal", SCEDS(2).AIRPORT_NAME(2))
+            ' A cut that is cancelled gives Add New and the menus back.
+            S.Form.LstLegs.Items(0).Selected = True
+            S.Form.ConMCut.PerformClick()
+            S.Form.ButCancel.PerformClick()
+            Assert.True(S.Form.ConMAddNew.Enabled)
+            Assert.True(S.Form.ContextMenuStrip2.Enabled)
+            Assert.True(S.Form.ContextMenuStrip3.Enabled)
         End Using
     End Sub
 

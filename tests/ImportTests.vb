@@ -54,4 +54,20 @@ Public Class ImportTests
             Assert.Equal("Scheds_Imported.txt", FSX_SCEDS_FILE_NAME)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub APlanLineThatCannotBeReadIsReportedAndEndsTheReading()
+        Using S As New Session()
+            ' The first line's quoted first field has text after its closing quote.
+            File.WriteAllLines(Path.Combine(S.Work, "FlightPlans_Test.txt"), {"""AC#1""x,N800PN,100%,24Hr,IFR"}.Concat(File.ReadAllLines(Path.Combine(Session.Data, "FlightPlans_Test.txt"))))
+            S.AddData("Aircraft_Test.txt")
+            SaveRegSettings("AiSort", "Folders", "TtoolsFolder", S.Work)
+            S.Dialogs.Answer(Path.Combine(S.Work, "FlightPlans_Test.txt"))
+            S.Form.MnuImport.PerformClick()
+            ' Each plan's legs are read from the first line on, so none is imported.
+            Assert.Contains("Loading Aborted", S.Dialogs.Seen)
+            Assert.False(TT_FLAG)
+            Assert.Equal(-1L, NUM_SCEDS)
+        End Using
+    End Sub
 End Class

@@ -22,6 +22,24 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
+    Public Sub LoadWithoutTheAircraftFileOrOfAPlanCutShortIsAborted()
+        Using S As New Session()
+            S.AddData("Scheds_Test.txt")
+            S.Dialogs.Answer(Path.Combine(S.Work, "Scheds_Test.txt"))
+            S.Form.mnuLoadSceds.PerformClick()
+            Assert.Equal({"Load FsX Scheds File", "Loading Aborted"}, S.Dialogs.Seen)
+            ' The file ends before the last plan's closing brace.
+            S.AddData("AcTyps_Test.txt")
+            File.WriteAllLines(Path.Combine(S.Work, "Scheds_Test.txt"), File.ReadAllLines(Path.Combine(Session.Data, "Scheds_Test.txt")).Take(18))
+            S.Dialogs.Answer(Path.Combine(S.Work, "Scheds_Test.txt"))
+            S.Form.mnuLoadSceds.PerformClick()
+            Assert.Equal("Loading Aborted", S.Dialogs.Seen.Last())
+            Assert.Equal(-1L, NUM_SCEDS)
+            Assert.Equal(0, S.Form.CmbScedAircraft.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewClearsTheSchedule()
         Using S As New Session()
             S.LoadSchedule()
@@ -50,10 +68,26 @@ Public Class ScheduleTests
     End Sub
 
     <Fact>
+    Public Sub SaveThatCannotWriteAFileShowsTheErrorAndClosesTheFiles()
+        Using S As New Session()
+            S.LoadSchedule()
+            ' A folder stands where the aircraft file would be written.
+            File.Delete(Path.Combine(S.Work, "AcTyps_Test.txt"))
+            Directory.CreateDirectory(Path.Combine(S.Work, "AcTyps_Test.txt"))
+            S.Form.MnuSave.PerformClick()
+            Assert.Equal("Error Saving files", S.Dialogs.Seen.Last())
+            ' The schedule file, written before the failure, is closed whole.
+            Assert.Equal(File.ReadAllLines(Path.Combine(Session.Data, "Scheds_Test.txt")), File.ReadAllLines(Path.Combine(S.Work, "Scheds_Test.txt")))
+            Assert.Equal(Cursors.Default, S.Form.Cursor)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SaveAsWritesTheFilesUnderTheNewNameWithCopies()
         Using S As New Session()
             S.LoadSchedule()
-            S.Dialogs.Answer(Path.Combine(S.Work, "Copy.txt"))
+            ' The name is chosen in another folder; the files go to the working folder.
+            S.Dialogs.Answer(Path.Combine(S.Scenery, "Copy.txt"))
             S.Form.MnuSaveAs.Visible = True
             S.Form.MnuSaveAs.Enabled = True
             S.Form.MnuSaveAs.PerformClick()
@@ -76,6 +110,8 @@ Public Class ScheduleTests
             Dim Stats As String = Path.Combine(S.Work, "Stats_Scheds_Test")
             Assert.Contains("error: Unable to find available parking at KGEG for Boeing 737-800 Pacific Northwest", File.ReadAllLines(Path.Combine(Stats, "TDBB.Log")))
             Assert.Equal({"KGEG: Needs more Small Gates for :Boeing 737-800 Pacific Northwest"}, File.ReadAllLines(Path.Combine(Stats, "Error.log")).Select(Function(L) L.Trim()))
+            ' The aircraft's runway types and the airport's runway surface are each kept.
+            Assert.Equal({"HARD", "ASPHALT"}, {AC_RWTYPE, AP_RWTYPE})
             Assert.True(File.Exists(Path.Combine(S.Work, "Scheds_Test.Bgl")))
             Assert.True(S.Form.MnuMoveBgl.Enabled)
         End Using
@@ -85,6 +121,8 @@ Public Class ScheduleTests
     Public Sub CompileWithExtraParkingHasNoErrorsRestoresTheListAndMovesTheBgl()
         Using S As New Session()
             S.LoadSchedule()
+            ' A list left with the .TDB suffix by an earlier compile gives way to the current one.
+            File.WriteAllLines(Path.Combine(S.Work, "AirportList.txt.TDB"), File.ReadAllLines(Path.Combine(S.Work, "AirportList.txt")).Take(7))
             S.Form.NupDParking.Value = 1
             S.Form.MnuCompile.PerformClick()
             Assert.False(File.Exists(Path.Combine(S.Work, "Stats_Scheds_Test", "Error.log")))

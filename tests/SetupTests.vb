@@ -47,6 +47,25 @@ Public Class SetupTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClosingSettupFoldersWhileAFolderIsMissingEndsIt()
+        Using S As New Session(Open:=False)
+            SaveRegSettings("AiSort", "Folders", "WorkingFolder", "")
+            S.Open()
+            Dim Ended As Boolean
+            ' The window is closed, not cancelled; the wait it ends is ended here in any case, so
+            ' that a failure does not hang the run.
+            S.Dialogs.Answer(CType(Sub(F As Form)
+                                       F.Close()
+                                       Ended = CARRY_ON
+                                       CARRY_ON = True
+                                   End Sub, Action(Of Form)))
+            S.Form.MnuFindFolders.PerformClick()
+            Assert.True(Ended)
+            Assert.False(Global.AiSort.My.MyProject.Forms.FrmFindFolders.Visible)
+        End Using
+    End Sub
+
     ' The restarted program (here, a second start of the test runner) leaves its mark.
     Private Shared Sub AssertRestarted()
         Dim Waited As Integer = 0
@@ -69,8 +88,12 @@ Public Class SetupTests
             ' others; the 737's first variant names its own runway types, its second none.
             Dim Heavy As String = Path.Combine(S.SimCopy, "SimObjects", "Heavy", "B747_400")
             Directory.CreateDirectory(Heavy)
-            File.WriteAllText(Path.Combine(Heavy, "Aircraft.cfg"), "[fltsim.0]" & vbLf & "title=Boeing 747-400 Heavy" & vbLf & "atc_heavy=1" & vbLf & "[GeneralEngineData]" & vbLf & "engine_type=1" & vbLf)
+            ' Its performance text runs past 512 characters before its range and ceiling.
+            File.WriteAllText(Path.Combine(Heavy, "Aircraft.cfg"), "[fltsim.0]" & vbLf & "title=Boeing 747-400 Heavy" & vbLf & "atc_heavy=1" & vbLf & "[GeneralEngineData]" & vbLf & "engine_type=1" & vbLf &
+                              "[General]" & vbLf & "performance=" & New String("a"c, 600) & "\n\nMaximum Range\t7,260 nm\nService Ceiling\t45,000 ft\n" & vbLf)
             File.WriteAllText(Path.Combine(S.SimCopy, "fsx.cfg"), "[MAIN]" & vbLf & "SimObjectPaths.0=SimObjects\Heavy" & vbLf & "SimObjectPaths.1=SimObjects\Airplanes" & vbLf)
+            ' The Dash 8's performance text ends without a separator and names no ceiling.
+            File.WriteAllText(Cfg, File.ReadAllText(Cfg).Replace("\nService Ceiling\t27,000 ft\n""", """"))
             Dim Jet As String = Path.Combine(S.SimCopy, "SimObjects", "Airplanes", "B737_800", "Aircraft.cfg")
             File.WriteAllText(Jet, File.ReadAllText(Jet).Replace("atc_heavy=0", "atc_heavy=0" & vbLf & "act_Runway_Types=HARD,SOFT"))
             S.Dialogs.Answer(CType(Sub(F As Form)
@@ -98,6 +121,8 @@ Public Class SetupTests
             Assert.Contains("[fltsim.0]" & vbCrLf & "title=Dash 8 Q400 Cascade Air", Text)
             Assert.Contains("atc_parking_types=RAMP" & vbCrLf, Text)
             Assert.DoesNotContain("GATE,RAMP", Text)
+            ' The ceiling is added after the range, which keeps its value.
+            Assert.Contains("\n\nMaximum Range\t1100\nService Ceiling\t35000ft\" & vbCrLf, Text)
             Dim Saved As String() = File.ReadAllLines(Path.Combine(Session.Home, "AiSortAc.dat"))
             Assert.Equal(5, Saved.Length)
             Dim Dash As String() = Saved.Single(Function(L) L.StartsWith("Dash 8")).Split(","c)
@@ -106,6 +131,9 @@ Public Class SetupTests
             ' types has its engine type's default.
             Assert.Equal({"Boeing 737-800 Cascade Air 4500 HARD", "Boeing 737-800 Pacific Northwest 4500 HARD|SOFT", "Boeing 747-400 Heavy 8000 HARD", "Cessna 208 Caravan Island Freight 1500 HARD|SOFT", "Dash 8 Q400 Cascade Air 1500 HARD|SOFT"},
                          Saved.Select(Function(L) L.Split(","c)).Select(Function(F) F(0) & " " & Trim(F(7)) & " " & F(8)).OrderBy(Function(L) L))
+            ' The 747's ceiling and range are read from the far end of its performance text.
+            Dim Jumbo As String() = Saved.Single(Function(L) L.StartsWith("Boeing 747")).Split(","c)
+            Assert.Equal({"450", "7260"}, {Jumbo(6), Jumbo(17)})
             ' The main window's aircraft list is filled from the file just saved.
             Assert.Equal(5, S.Form.CmbFsArcraft.Items.Count)
             Assert.True(S.Form.ConMAddNewAircraft.Enabled)
@@ -141,6 +169,27 @@ Public Class SetupTests
     End Sub
 
     <Fact>
+    Public Sub AircraftEditorRescansFewerAircraftThanTheRowSelected()
+        Using S As New Session()
+            ' fsx.cfg names a folder with the Caravan alone.
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(S.SimCopy, "SimObjects", "Airplanes", "C208_Caravan"), Path.Combine(S.SimCopy, "SimObjects", "One", "C208_Caravan"))
+            File.WriteAllText(Path.Combine(S.SimCopy, "fsx.cfg"), "[MAIN]" & vbLf & "SimObjectPaths.0=SimObjects\One" & vbLf)
+            Dim Rebuilt As String()
+            S.Dialogs.Answer(CType(Sub(F As Form)
+                                       Dim D As FrmCreateAircraftTxt = CType(F, FrmCreateAircraftTxt)
+                                       D.LstAircraft.Items(2).Selected = True
+                                       Session.CallPrivate(D, "LstAircraft_Click", Nothing, EventArgs.Empty)
+                                       D.MnuCreateAircraftTxt.PerformClick()
+                                       Rebuilt = Titles(D)
+                                       D.ButSave.PerformClick()
+                                   End Sub, Action(Of Form)))
+            S.Form.MnuEditAisortAc_Dat.PerformClick()
+            Assert.Equal({"Cessna 208 Caravan Island Freight"}, Rebuilt)
+            Assert.Equal({"Cessna 208 Caravan Island Freight , Island Freight"}, S.Form.CmbFsArcraft.Items.Cast(Of String)())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditAirportNamesRewritesTheNamesRebuildsTheInfoAndRestarts()
         Dim Names As String = Path.Combine(Session.Home, "AirportNames.txt")
         Dim Shipped As String = File.ReadAllText(Names)
@@ -162,6 +211,19 @@ Public Class SetupTests
                 Assert.Equal(Renamed, File.ReadAllLines(Names))
                 Assert.Equal(Renamed, File.ReadAllLines(Path.Combine(Session.Home, "AirportDatA.txt")).Select(Function(L) L.Split(","c)(0) & "," & L.Split(","c)(8)))
                 Assert.Equal(1, S.Dialogs.Seen.Count)
+                AssertRestarted()
+                ' In the restarted program, without AirportList.txt in the working folder, the
+                ' rebuild says so and the program restarts again.
+                S.Restart()
+                File.Delete(RestartMark)
+                File.Delete(Path.Combine(S.Work, "AirportList.txt"))
+                S.Form.MnuEditAirportNames.PerformClick()
+                Session.CallPrivate(S.Form, "CmbAcio_GotFocus", Nothing, EventArgs.Empty)
+                S.Form.CmbAcio.Text = "KGEG"
+                S.Dialogs.Answer("Spokane")
+                S.Form.ConmEditThisAircraftName.PerformClick()
+                S.Form.ButOk.PerformClick()
+                Assert.Equal(3, S.Dialogs.Seen.Count)
                 AssertRestarted()
             End Using
         Finally

@@ -11,6 +11,12 @@ Public Class StartTests
     <Fact>
     Public Sub StartReadsTheSavedFoldersAndFillsTheAircraftAndAirportLists()
         Using S As New Session(Open:=False)
+            ' A short line before the first airport and a row of seven fields among them are passed
+            ' over; every airport of eight fields is read.
+            Dim List As String = Path.Combine(S.Work, "AirportList.txt")
+            Dim Rows As New List(Of String)(File.ReadAllLines(List))
+            Rows.Insert(7, "KXXX,46.0,-120.0,1000,C,1,1.0")
+            File.WriteAllLines(List, {"Airports"}.Concat(Rows))
             S.Open()
             ' Every folder and file checks out, fsx.cfg's path among them, so no red note.
             Assert.Equal(Path.Combine(S.SimCopy, "fsx.cfg"), FSX_CFG)
@@ -36,6 +42,11 @@ Public Class StartTests
             S.Open()
             Assert.Equal(Color.Red, S.Form.LblNote.ForeColor)
             Assert.StartsWith("Some of the Folders Or Files Are not Found", S.Form.LblNote.Text)
+            Assert.Equal(0, S.Form.CmbFsArcraft.Items.Count)
+            ' An AiSortAc.dat with no aircraft in it leaves the list empty.
+            File.WriteAllText(Path.Combine(Session.Home, "AiSortAc.dat"), "")
+            S.Restart()
+            Assert.Equal("", S.Form.LblNote.Text)
             Assert.Equal(0, S.Form.CmbFsArcraft.Items.Count)
         End Using
     End Sub

@@ -10,7 +10,8 @@ Public Class Session
     Public Shared ReadOnly Sim As String = Path.Combine(Repo, "stubs", "sim")
     Public Shared ReadOnly Data As String = Path.Combine(Repo, "tests", "data")
     Public Shared ReadOnly Home As String = Application.StartupPath
-    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "aisort-work-" & Guid.NewGuid().ToString("N"))
+    ' The working folder's name holds a space, as the usual install folders' names do.
+    Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "aisort work-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Scenery As String = Path.Combine(Work, "AI", "Scenery")
     Public ReadOnly SimCopy As String = Path.Combine(Work, "sim")
     Public ReadOnly Sdk As String = Path.Combine(SimCopy, "SDK", "Environment Kit", "Traffic Toolbox SDK")
