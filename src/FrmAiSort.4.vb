@@ -245,8 +245,8 @@ SKIP_AIRPLANES:
 
             Catch ex As Exception
                 ' Any bad record sets NUM_SCEDS to -1, so schedules already read stay in SCEDS but
-                ' are treated as not loaded. A line the parser cannot read, or the end of the file
-                ' before a plan's "}", is named by the parser's own text.
+                ' are treated as not loaded. A line the parser cannot read is named by its own text;
+                ' the end of the file before a plan's "}" leaves no line to name.
                 If STRI Is Nothing OrElse TypeOf ex Is MalformedLineException Then STRI = {MyReader.ErrorLine}
                 MsgBox("( " & STRI(0) & " ) is causing an error in " & FSX_SCEDS_FILE_NAME, , "Loading Aborted")
                 NUM_SCEDS = -1
