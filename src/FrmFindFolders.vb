@@ -288,8 +288,6 @@ Public Class FrmFindFolders
         End If
         Dim s As String
         s = FolderBrowser.SelectedPath
-        Dim l As Integer
-        l = Len(s)
         Try
             ' Under Option Compare Text this matches "\Scenery" in any case, e.g. "D:\AI\Scenery"
             ' ends in "\Scenery" and nothing is appended; a shorter path such as "D:\" gets it.
