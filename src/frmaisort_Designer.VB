@@ -1,4 +1,0 @@
-Partial Class FrmAiSort
-    Inherits System.Windows.Forms.Form
-
-End Class
