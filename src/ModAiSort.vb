@@ -1178,7 +1178,7 @@ Module ModAiSort
             ' Frees the large names table once every airport has its name.
             ReDim AIRPORT_NAMES(0)
             System.Windows.Forms.Application.DoEvents()
-            Array.Sort(AIR_PORTS, New Cpr) ' only needed if adding new icao's
+            Array.Sort(AIR_PORTS, New AirportComparer) ' only needed if adding new icao's
             System.Windows.Forms.Application.DoEvents()
             Dim inFile As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(HOME_DIR + "\AirportDatA.txt", False)
             inFile.AutoFlush = True

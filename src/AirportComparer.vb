@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Public Class Cpr
+Public Class AirportComparer
     Implements IComparer
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
         Dim Airport1 As ModAiSort.Struct_Airport = CType(x, ModAiSort.Struct_Airport)
