@@ -238,9 +238,8 @@ Partial Public Class FrmAiSort
             CURRENT_LEG = ListViewItem.Index
         Next
 
-        ' Style 4 is Yes/No, and 7 is the No answer.
-        ANSWER = MsgBox("Are you Sure you want to delete this leg", 4, "Leg " & CURRENT_LEG)
-        If ANSWER = 7 Then
+        ANSWER = MsgBox("Are you Sure you want to delete this leg", MsgBoxStyle.YesNo, "Leg " & CURRENT_LEG)
+        If ANSWER = MsgBoxResult.No Then
             EDIT_MODE = ""
             LblNote.Text = ""
             Exit Sub
@@ -474,8 +473,8 @@ Partial Public Class FrmAiSort
 
             ' During an import, No discards everything via New, and Yes saves the imported
             ' schedules under a new name and reloads the aircraft list.
-            Answer = MsgBox("Do you Wish to keep the Schedules Already Imported", 4, "Import Canceled")
-            If Answer = 7 Then
+            Answer = MsgBox("Do you Wish to keep the Schedules Already Imported", MsgBoxStyle.YesNo, "Import Canceled")
+            If Answer = MsgBoxResult.No Then
                 LblNote.Text = ""
                 MnuNew.PerformClick()
                 LblNote.Text = ""

@@ -171,8 +171,8 @@ Partial Public Class FrmAiSort
             Exit Sub
         End If
         Response = MsgBox("Delete " & SCEDS(CURRENT_PLAN).TAIL_NUM & " and its flight Sheds ? ", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "Delete")
-        ' 6 is the Yes result of MsgBox. Any other answer deletes nothing.
-        If Response = 6 Then
+        ' Any answer but Yes deletes nothing.
+        If Response = MsgBoxResult.Yes Then
             Me.Cursor = Cursors.WaitCursor
             DeletePlan(CURRENT_PLAN)
             Response = CmbScedAircraft.SelectedIndex
@@ -301,8 +301,7 @@ Partial Public Class FrmAiSort
             Exit Sub
         End If
         Response = MsgBox("Delete '" & CmbScedAircraft.Text & "' and all its Tailnumbers from this set", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "Delete Aircraft")
-        ' 7 is the No result of MsgBox.
-        If Response = 7 Then
+        If Response = MsgBoxResult.No Then
             Exit Sub
         End If
         Me.Cursor = Cursors.WaitCursor

@@ -221,7 +221,7 @@ SkipIt:
     Private Sub HelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem.Click
 
         Dim ret As Integer
-        ret = ShellExecute(Me.Handle, Nothing, "AiSortHelp.chm", Nothing, HOME_DIR, 1)
+        ret = ShellExecute(Me.Handle, Nothing, "AiSortHelp.chm", Nothing, HOME_DIR, SW_SHOWNORMAL)
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
