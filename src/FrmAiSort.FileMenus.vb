@@ -277,7 +277,7 @@ Partial Public Class FrmAiSort
                 EnableEditBoxs(False)
                 ' The search resumes at schedule CUR_CMBACR, leg CUR_CMBPLN + 1. CUR_CMBPLN is
                 ' reset to -1 after each schedule, so later schedules are searched from leg 0.
-                For k = CLng(CUR_CMBACR) To NUM_SCEDS
+                For k = CUR_CMBACR To NUM_SCEDS
                     For i = CUR_CMBPLN + 1 To SCEDS(k).NUM_LEGS
                         ' j keeps the leg index because i is reused below for combo box indexes.
                         j = i
@@ -289,7 +289,7 @@ Partial Public Class FrmAiSort
                             ' merely starts with this one.
                             i = CmbScedAircraft.FindString(SCEDS(k).AC_KEY & ",")
                             CmbScedAircraft.SelectedIndex = i
-                            i = CmbSCedPlan.FindString(SCEDS(CInt(k)).AC_KEY & "," & SCEDS(CInt(k)).TAIL_NUM)
+                            i = CmbSCedPlan.FindString(SCEDS(k).AC_KEY & "," & SCEDS(k).TAIL_NUM)
                             CmbSCedPlan.SelectedIndex = i
 
                             EnsureVisible(j)

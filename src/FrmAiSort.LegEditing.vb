@@ -145,7 +145,7 @@ Partial Public Class FrmAiSort
 
                 ' Plan list entries are comma-joined as aircraft key, tail number, density,
                 ' repeat, IFR/VFR.
-                CmbSCedPlan.Items.Add(CStr(AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY) & "," & TxtTailNumber.Text & "," & Trim(Str(NupdDensity.Value)) & "," & CmbRepeat.Text & "," & CmbIFRVFR.Text)
+                CmbSCedPlan.Items.Add(AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY & "," & TxtTailNumber.Text & "," & Trim(Str(NupdDensity.Value)) & "," & CmbRepeat.Text & "," & CmbIFRVFR.Text)
 
                 NUM_SCEDS = NUM_SCEDS + 1
                 ' ReDim Preserve adds one plan, but its leg arrays start unallocated and must be
@@ -184,7 +184,7 @@ Partial Public Class FrmAiSort
 
                 ' FindString matches by prefix and returns the first hit, so the "key,tail" prefix
                 ' selects the first plan with this aircraft and tail number.
-                CmbSCedPlan.SelectedIndex = CmbSCedPlan.FindString(CStr(AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY) & "," & TxtTailNumber.Text)
+                CmbSCedPlan.SelectedIndex = CmbSCedPlan.FindString(AIRCRAFT(CURRENT_AIRCRAFT).AIRCRAFT_KEY & "," & TxtTailNumber.Text)
                 EDIT_MODE = "Compiled"
                 EnableMenus()
 
@@ -287,8 +287,8 @@ Partial Public Class FrmAiSort
                 ' Columns used: 2 flight level, 3 flight number, 4 ICAO, 6 touch-and-go.
                 CmbAcio.Text = Trim(ListViewItem.SubItems(4).Text)
                 ' Reverses the stored hundreds, e.g. "350" becomes 35000.
-                NupDnFltLevel.Value = CDec((Val(ListViewItem.SubItems(2).Text)) * 100)
-                NupDnFltNum.Value = CDec(Val(ListViewItem.SubItems(3).Text))
+                NupDnFltLevel.Value = Val(ListViewItem.SubItems(2).Text) * 100
+                NupDnFltNum.Value = Val(ListViewItem.SubItems(3).Text)
                 TempStr = Trim(ListViewItem.SubItems(6).Text)
 
                 If TempStr > "" Then

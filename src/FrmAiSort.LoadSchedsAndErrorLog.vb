@@ -180,8 +180,8 @@ SKIP_AIRPLANES:
                 ' 0 for the first.
                 For X = 0 To NUM_AIRCRAFT
 
-                    If CLng(AC_key) = CLng(AIRCRAFT(X).AIRCRAFT_KEY) Then
-                        CRUISE_SPEED = CInt(Val(AIRCRAFT(X).CRUISE))
+                    If AC_key = AIRCRAFT(X).AIRCRAFT_KEY Then
+                        CRUISE_SPEED = Val(AIRCRAFT(X).CRUISE)
 
                         Exit For
 

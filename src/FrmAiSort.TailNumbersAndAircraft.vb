@@ -36,7 +36,7 @@ Partial Public Class FrmAiSort
         SCEDS(CURRENT_PLAN).DESTINATION(CURRENT_LEG) = CmbAcio.Text
         ' The level is stored in hundreds of feet with integer division. E.g. 25000 gives "250",
         ' and 25050 also gives "250".
-        SCEDS(CURRENT_PLAN).FLT_LEVEL(CURRENT_LEG) = Trim$(Str$(CLng(NupDnFltLevel.Value) \ 100))
+        SCEDS(CURRENT_PLAN).FLT_LEVEL(CURRENT_LEG) = Trim$(Str$(NupDnFltLevel.Value \ 100))
         SCEDS(CURRENT_PLAN).FLT_NUM(CURRENT_LEG) = Trim$(Str$(NupDnFltNum.Value))
         SCEDS(CURRENT_PLAN).AIRPORT_NAME(CURRENT_LEG) = CmbAirportName.Text
         ' Arrival is worked out before the touch-and-go fields because TG_TIME is the gap from

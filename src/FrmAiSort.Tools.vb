@@ -37,7 +37,7 @@ Partial Public Class FrmAiSort
                 ' inside that airport's block. Each step adds 7 entries; a value of 2 adds 14
                 ' lines per airport, and 0 adds none.
                 If InStr(MyLines, "}", CompareMethod.Text) Then
-                    For I = 1 To CInt(NupDParking.Value)
+                    For I = 1 To NupDParking.Value
                         PrintLine(2, "    PARKING,10.0,RAMP")
                         PrintLine(2, "    PARKING,14.0,RAMP")
                         PrintLine(2, "    PARKING,18.0,RAMP")
@@ -136,7 +136,7 @@ Partial Public Class FrmAiSort
         CmbAirportName.SelectedText = ""
         CmbAirportName.SelectedText = NewName
         ' Found must index the airport being edited, since saving pairs the two lists by position.
-        CmbAirportName.Items(CInt(Found)) = NewName
+        CmbAirportName.Items(Found) = NewName
     End Sub
 
     Private Sub WriteAirportNames()
@@ -172,7 +172,7 @@ Partial Public Class FrmAiSort
                 MyLine = MyReader.ReadFields()
                 ' NUM_AIRCRAFT is an inclusive upper index. Every aircraft with a matching trimmed
                 ' title is updated, so duplicate titles all receive the row.
-                For LineCount = 0 To CInt(NUM_AIRCRAFT)
+                For LineCount = 0 To NUM_AIRCRAFT
                     If Trim(AIRCRAFT(LineCount).TITLE) = Trim(MyLine(0)) Then
                         AIRCRAFT(LineCount).CRUISE = MyLine(3)
                         AIRCRAFT(LineCount).MIN_ALT = MyLine(4)

@@ -423,7 +423,7 @@ Module ModAiSort
             Dim DAY_DES As Integer
             Dim HH As Integer
             Dim mins As Long
-            DAY_DES = CInt(Int(Lmins \ 1440))
+            DAY_DES = Int(Lmins \ 1440)
             Select Case DAY_DES
                 Case 6
                     dmm = " Sun "
@@ -447,7 +447,7 @@ Module ModAiSort
                     dmm = "Wed"
 
             End Select
-            HH = CInt(Int((Lmins - DAY_DES * 1440) \ 60))
+            HH = Int((Lmins - DAY_DES * 1440) \ 60)
             mins = Lmins - (DAY_DES * 1440 + HH * 60)
             If Flg = True Then
                 DayTimeFromMins = Format(HH, "##00") + ":" + Format(mins, "##00")
@@ -467,13 +467,13 @@ Module ModAiSort
     Public Function GetMins(ByVal InTime As String) As Long
         Dim mins As Long, hh As Long, DD As Long
         If Len(InTime) = 5 Then
-            DD = CLng(Val(Mid(InTime, 1, 1)))
+            DD = Val(Mid(InTime, 1, 1))
             InTime = Mid(InTime, 2)
 
         End If
-        hh = CLng(Val(Mid(InTime, 1, 2)))
-        mins = CLng(Val(Mid(InTime, 3, 2)))
-        GetMins = CLng(DD * 1440 + hh * 60 + mins)
+        hh = Val(Mid(InTime, 1, 2))
+        mins = Val(Mid(InTime, 3, 2))
+        GetMins = DD * 1440 + hh * 60 + mins
     End Function
 
     ''' <summary>
@@ -554,18 +554,18 @@ Module ModAiSort
         End If
         loc = InStr(inpt, "/")
         If loc > 0 Then
-            dd = CInt(Val(Microsoft.VisualBasic.Left$(inpt, 1)))
+            dd = Val(Microsoft.VisualBasic.Left$(inpt, 1))
             inp1 = Mid(inpt, loc + 1)
             dd = dd - 1
             If dd < 0 Then dd = 6
-            hh = CInt(Val(Mid(inp1, 1, 2)))
-            ms = CInt(Val(Mid(inp1, 4, 2)))
-            TtTimeToMIns = Trim(Str(CInt(dd * 1440 + hh * 60 + ms)))
+            hh = Val(Mid(inp1, 1, 2))
+            ms = Val(Mid(inp1, 4, 2))
+            TtTimeToMIns = Trim(Str(dd * 1440 + hh * 60 + ms))
         Else : inp1 = inpt
             dd = dd - 1
-            hh = CInt(Val(Mid(inp1, 1, 2)))
-            ms = CInt(Val(Mid(inp1, 4, 2)))
-            TtTimeToMIns = Trim(Str(CInt(hh * 60 + ms)))
+            hh = Val(Mid(inp1, 1, 2))
+            ms = Val(Mid(inp1, 4, 2))
+            TtTimeToMIns = Trim(Str(hh * 60 + ms))
         End If
     End Function
 
@@ -768,8 +768,8 @@ Module ModAiSort
                 Else
                     ' nmph must be above zero; zero makes the time infinite and CLng raises an
                     ' overflow.
-                    Flt_time = CSng(nm / nmph)
-                    lrtn1 = CLng(Int(Flt_time * 60))
+                    Flt_time = nm / nmph
+                    lrtn1 = Int(Flt_time * 60)
                     GetFlightTime = lrtn1
                 End If
             End If
@@ -816,12 +816,12 @@ Module ModAiSort
         ac = SCEDS(pn).AC_KEY
         For iaccount = 0 To NUM_AIRCRAFT
             If ac = AIRCRAFT(iaccount).AIRCRAFT_KEY Then
-                cruisespeed = CType(Val(AIRCRAFT(iaccount).CRUISE), Integer)
+                cruisespeed = Val(AIRCRAFT(iaccount).CRUISE)
                 Exit For
             End If
         Next
 
-        P2 = CType(Val(SCEDS(pn).DEP_TIME(0)), Long)
+        P2 = Val(SCEDS(pn).DEP_TIME(0))
         ' Each pass re-times every leg in order. The loop ends only when the last departure and
         ' the last arrival both fit within LongestLegMins (10080, one week of minutes). The
         ' arrival is taken relative to the first departure, plus parking.
@@ -831,11 +831,11 @@ Module ModAiSort
             ' Routes are circular: leg 0 flies from the last leg's destination, so the first
             ' flight time is measured from there.
             dest = SCEDS(pn).DESTINATION(SCEDS(pn).NUM_LEGS)
-            PD = CType(Val(SCEDS(pn).DEP_TIME(0)), Long)
+            PD = Val(SCEDS(pn).DEP_TIME(0))
             If Val(SCEDS(pn).TG_TIME(SCEDS(pn).NUM_LEGS)) > 0 Then
-                oldValue = CType(Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS)), Long)
+                oldValue = Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS))
             Else
-                oldValue = CType(Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS)), Long)
+                oldValue = Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS))
             End If
             If oldValue >= LongestLegMins Then
                 ' The over-availability feature of Timemasters
@@ -850,11 +850,11 @@ Module ModAiSort
             'TROUBLE TO HERE
             Dim p5 As Boolean = False
             For Ps = 0 To SCEDS(pn).NUM_LEGS
-                minsgn = CType(Val(SCEDS(pn).T_G(Ps)), Long)
-                PD = CType(Val(SCEDS(pn).DEP_TIME(Ps)), Long)
+                minsgn = Val(SCEDS(pn).T_G(Ps))
+                PD = Val(SCEDS(pn).DEP_TIME(Ps))
                 repeat = Ps + 1
                 If Ps = SCEDS(pn).NUM_LEGS Then repeat = 0
-                PA = CType(Val(SCEDS(pn).DEP_TIME(repeat)), Long)
+                PA = Val(SCEDS(pn).DEP_TIME(repeat))
                 ' For the last leg the next departure is leg 0 of the following cycle. DEP_TIME(0)
                 ' is made absolute here and turned back into an offset below. That offset is
                 ' capped at the first departure read before the loop (P2).
@@ -912,12 +912,12 @@ Module ModAiSort
 
             End If
             If G_CANCEL = True Then Exit Sub
-            Dim ndep As Long = CType(Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS)), Long)
+            Dim ndep As Long = Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS))
             ' narr is the last arrival carried into the next cycle: arrival minus the first
             ' departure plus parking. Example: arrival 10200 with P2 120 gives 10125, still over
             ' 10080, so another pass runs.
-            Dim narr As Long = CType(Val(SCEDS(pn).AR_TIME(SCEDS(pn).NUM_LEGS)) - P2 + PARKING_TIME, Long)
-            If Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS)) > 0 Then narr = CType(Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS)), Long)
+            Dim narr As Long = Val(SCEDS(pn).AR_TIME(SCEDS(pn).NUM_LEGS)) - P2 + PARKING_TIME
+            If Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS)) > 0 Then narr = Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS))
             ' If the last departure has not changed after five passes, the gaps can shrink no
             ' further and the plan is reported as having too many legs.
             If lastDep = ndep And cont > 4 Then
@@ -996,12 +996,12 @@ Module ModAiSort
         ac = SCEDS(pn).AC_KEY
         For iaccount = 0 To NUM_AIRCRAFT
             If ac = AIRCRAFT(iaccount).AIRCRAFT_KEY Then
-                cruisespeed = CType(Val(AIRCRAFT(iaccount).CRUISE), Integer)
+                cruisespeed = Val(AIRCRAFT(iaccount).CRUISE)
                 Exit For
             End If
         Next
 
-        P2 = CType(Val(SCEDS(pn).DEP_TIME(0)), Long)
+        P2 = Val(SCEDS(pn).DEP_TIME(0))
 
         Do
             cont = cont + 1
@@ -1010,11 +1010,11 @@ Module ModAiSort
             ' pass; it is not reset to 0 each time.
             Dim pln As Integer
             dest = SCEDS(pn).DESTINATION(SCEDS(pn).NUM_LEGS)
-            PD = CType(Val(SCEDS(pn).DEP_TIME(0)), Long)
+            PD = Val(SCEDS(pn).DEP_TIME(0))
             If Val(SCEDS(pn).TG_TIME(SCEDS(pn).NUM_LEGS)) > 0 Then
-                oldValue = CType(Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS)), Long)
+                oldValue = Val(SCEDS(pn).T_G(SCEDS(pn).NUM_LEGS))
             Else
-                oldValue = CType(Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS)), Long)
+                oldValue = Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS))
             End If
             If oldValue >= LongestLegMins Then
                 ' The over-availability feature of Timemasters
@@ -1029,11 +1029,11 @@ Module ModAiSort
             'TROUBLE TO HERE
             Dim p5 As Boolean = False
             For Ps = 0 To SCEDS(pn).NUM_LEGS
-                PD = CType(Val(SCEDS(pn).DEP_TIME(Ps)), Long)
+                PD = Val(SCEDS(pn).DEP_TIME(Ps))
                 repeat = Ps + 1
                 If Ps = SCEDS(pn).NUM_LEGS Then repeat = 0
-                PA = CType(Val(SCEDS(pn).DEP_TIME(repeat)), Long)
-                minsgn = CType(Val(SCEDS(pn).T_G(Ps)), Long)
+                PA = Val(SCEDS(pn).DEP_TIME(repeat))
+                minsgn = Val(SCEDS(pn).T_G(Ps))
                 If repeat = 0 Then PA = PD + PA
                 OUT_DES = SCEDS(pn).DESTINATION(Ps)
                 If dest <> OUT_DES Then
@@ -1075,8 +1075,8 @@ Module ModAiSort
 
             End If
             If G_CANCEL = True Then Exit Sub
-            Dim ndep As Long = CType(Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS)), Long)
-            Dim narr As Long = CType(Val(SCEDS(pn).AR_TIME(SCEDS(pn).NUM_LEGS)) - P2 + PARKING_TIME, Long)
+            Dim ndep As Long = Val(SCEDS(pn).DEP_TIME(SCEDS(pn).NUM_LEGS))
+            Dim narr As Long = Val(SCEDS(pn).AR_TIME(SCEDS(pn).NUM_LEGS)) - P2 + PARKING_TIME
             If lastDep = ndep And cont > 4 Then
                 ' Instead of a message, a stalled plan is flagged with INCREASE_ING so that the
                 ' period in IN_CREASE can be tried.
@@ -1141,7 +1141,7 @@ Module ModAiSort
                     currentRow = oReader1.ReadFields()
                     ' An airport row has eight fields; its RUNWAY and PARKING rows, and any other
                     ' short row, are passed over.
-                    If CType(currentRow, String()).Count > 7 Then
+                    If currentRow.Count > 7 Then
 
                         temp = temp + 1
                         FrmAiSort.Prog1(27000, temp)
@@ -1150,10 +1150,10 @@ Module ModAiSort
                         AIR_PORTS(temp).icao = currentRow(0).ToUpper
                         AIR_PORTS(temp).LAT = Val(currentRow(1))
                         AIR_PORTS(temp).LON = Val(currentRow(2))
-                        AIR_PORTS(temp).Alt = CType(Val(currentRow(3)), Single)
+                        AIR_PORTS(temp).Alt = Val(currentRow(3))
                         AIR_PORTS(temp).AIRSP = currentRow(4)
-                        AIR_PORTS(temp).NACT = CType(Val(currentRow(5)), Integer)
-                        AIR_PORTS(temp).TSCL = CType(Val(currentRow(6)), Single)
+                        AIR_PORTS(temp).NACT = Val(currentRow(5))
+                        AIR_PORTS(temp).TSCL = Val(currentRow(6))
                         AIR_PORTS(temp).COUNTRY = currentRow(7)
                         ' Names are matched by a linear scan per airport; airports without a match
                         ' get " ".
@@ -1214,12 +1214,12 @@ Module ModAiSort
                     ReDim Preserve AIR_PORTS(temp)
                     System.Windows.Forms.Application.DoEvents()
                     AIR_PORTS(temp).icao = myline(0).ToUpper
-                    AIR_PORTS(temp).LAT = CType(Val(myline(1)), Double)
-                    AIR_PORTS(temp).LON = CType(Val(myline(2)), Double)
-                    AIR_PORTS(temp).Alt = CType(Val(myline(3)), Single)
+                    AIR_PORTS(temp).LAT = Val(myline(1))
+                    AIR_PORTS(temp).LON = Val(myline(2))
+                    AIR_PORTS(temp).Alt = Val(myline(3))
                     AIR_PORTS(temp).AIRSP = myline(4)
-                    AIR_PORTS(temp).NACT = CType(Val(myline(5)), Integer)
-                    AIR_PORTS(temp).TSCL = CType(Val(myline(6)), Single)
+                    AIR_PORTS(temp).NACT = Val(myline(5))
+                    AIR_PORTS(temp).TSCL = Val(myline(6))
                     AIR_PORTS(temp).COUNTRY = myline(7)
                     AIR_PORTS(temp).AP_NAME = myline(8)
                     FrmAiSort.CmbAcio.Items.Add(AIR_PORTS(temp).icao)
@@ -1246,7 +1246,7 @@ Module ModAiSort
         Dim strA(7) As String
         cnt1 = SCEDS(Pl).NUM_LEGS
         Dim itm As Long
-        If CType(Val(SCEDS(Pl).NUM_LEGS), Double) > 15 Then itm = SCEDS(Pl).NUM_LEGS * 30
+        If Val(SCEDS(Pl).NUM_LEGS) > 15 Then itm = SCEDS(Pl).NUM_LEGS * 30
         Do
             System.Windows.Forms.Application.DoEvents()
             If Val(SCEDS(Pl).DEP_TIME(0)) + itm > Val(SCEDS(Pl).DEP_TIME(SCEDS(Pl).NUM_LEGS)) Then
@@ -1346,10 +1346,10 @@ Module ModAiSort
         Dim prev As Integer, tbl As Long
         Dim outp As Object, dest As String, arr As String
         prev = leg - 1
-        If leg = 0 Then prev = CType(Val(SCEDS(plan).NUM_LEGS), Integer)
+        If leg = 0 Then prev = Val(SCEDS(plan).NUM_LEGS)
         dest = SCEDS(plan).DESTINATION(prev)
         arr = SCEDS(plan).DESTINATION(leg)
-        tbl = GetFlightTime(dest, arr, CType(Val(AIRCRAFT(CURRENT_AIRCRAFT).CRUISE), Integer))
+        tbl = GetFlightTime(dest, arr, Val(AIRCRAFT(CURRENT_AIRCRAFT).CRUISE))
         ' A failed lookup is cleared here, so the result is then the departure time alone.
         If G_CANCEL = True Then G_CANCEL = False
         outp = tbl + Val(SCEDS(plan).DEP_TIME(leg))
@@ -1392,12 +1392,12 @@ Module ModAiSort
         Dim i As Integer
         Dim prev As Long
         Dim nt As Long
-        Dim tx As Long = CType(Val(SCEDS(CURRENT_PLAN).DEP_TIME(Lg)), Long)
+        Dim tx As Long = Val(SCEDS(CURRENT_PLAN).DEP_TIME(Lg))
         If SCEDS(PL).NUM_LEGS < 1 Then Exit Sub
         i = Lg
         Select Case i
             Case 0
-                nt = CType(Val(SCEDS(PL).DEP_TIME(Lg + 1)), Long)
+                nt = Val(SCEDS(PL).DEP_TIME(Lg + 1))
                 Try
                     If tx >= nt Then tx = nt \ 2
                 Catch
@@ -1405,7 +1405,7 @@ Module ModAiSort
                 End Try
 
             Case SCEDS(PL).NUM_LEGS
-                prev = CType(Val(SCEDS(PL).DEP_TIME(SCEDS(PL).NUM_LEGS - 1)), Long)
+                prev = Val(SCEDS(PL).DEP_TIME(SCEDS(PL).NUM_LEGS - 1))
                 Try
                     If tx <= prev Then tx = ((10080 - prev) \ 2) + prev
                 Catch
@@ -1413,8 +1413,8 @@ Module ModAiSort
                 End Try
 
             Case Else
-                prev = CType(Val(SCEDS(PL).DEP_TIME(Lg - 1)), Long)
-                nt = CType(Val(SCEDS(PL).DEP_TIME(Lg + 1)), Long)
+                prev = Val(SCEDS(PL).DEP_TIME(Lg - 1))
+                nt = Val(SCEDS(PL).DEP_TIME(Lg + 1))
                 If tx >= nt Or tx <= prev Then tx = ((nt - prev) \ 2) + prev
         End Select
         SCEDS(PL).DEP_TIME(Lg) = Str(tx)
@@ -1495,9 +1495,9 @@ Module ModAiSort
     ''' just above half of MAX_ALT plus 1 up to MAX_ALT plus 1. Example: 35000 gives 17501 to 35001.
     ''' </summary>
     Public Sub CheckAltitude(ByVal p, ByVal l)
-        Dim inpt As Long = CType(Val(SCEDS(CInt(p)).FLT_LEVEL(l)), Long)
+        Dim inpt As Long = Val(SCEDS(CInt(p)).FLT_LEVEL(l))
         Randomize(inpt)
-        Dim Calt As Long = CType(Val(AIRCRAFT(CURRENT_AIRCRAFT).MAX_ALT), Long)
+        Dim Calt As Long = Val(AIRCRAFT(CURRENT_AIRCRAFT).MAX_ALT)
         If Calt <= inpt Then
             inpt = Int(Calt - ((Calt / 2) * Rnd()) + 1)
             SCEDS(CInt(p)).FLT_LEVEL(l) = Trim(Str(inpt))
