@@ -139,15 +139,14 @@ Way:
         Application.DoEvents()
         ' The name is cut at its first dot, and a name without one is taken whole. For example,
         ' "Sched.txt" gives "Sched", so the output is Sched.Bgl and the stats go to Stats_Sched.
-        Dim aPath As String = FSX_SCEDS_FILE_NAME
-        Dim ATool As VariantType = InStr(aPath, ".", CompareMethod.Text)
-        If ATool = 0 Then ATool = Len(aPath) + 1
-        Dim Newone As String = Mid(aPath, 1, ATool - 1)
+        Dim DotPos As Integer = InStr(FSX_SCEDS_FILE_NAME, ".", CompareMethod.Text)
+        If DotPos = 0 Then DotPos = Len(FSX_SCEDS_FILE_NAME) + 1
+        Dim BaseName As String = Mid(FSX_SCEDS_FILE_NAME, 1, DotPos - 1)
         Dim HldAirP As String
         Dim HldSched As String
         Dim HldAc As String
         Dim HLDCOU As String
-        Dim hld211 As String
+        Dim HldStats As String
         Dim HldLogs As String
         Dim HldOutPut As String
         Dim HldAutoScehd As String
@@ -155,18 +154,18 @@ Way:
         ' The builder switches name files without a folder, so the current directory is set to the
         ' traffic folder first.
         ChDir(FSX_TRAFFIC_FOLDER)
-        STATS_DIR = FSX_TRAFFIC_FOLDER & "\Stats_" & Newone
-        HldOutPut = " /Output=" & Newone & ".Bgl"
-        BGL_SCEDS_FILE_NAME = Newone & ".Bgl"
+        STATS_DIR = FSX_TRAFFIC_FOLDER & "\Stats_" & BaseName
+        HldOutPut = " /Output=" & BaseName & ".Bgl"
+        BGL_SCEDS_FILE_NAME = BaseName & ".Bgl"
         ' The folder may hold spaces, so the paths in it are quoted.
         HldLogs = " /Log=""" & STATS_DIR & "\TDBB.Log"""
         HldSched = " /Schedules=" & FSX_SCEDS_FILE_NAME
         HldAc = " /AircraftTypes=" & FSX_AIRPLANES_FILE_NAME
         HldAirP = " /Airports=" & FSXAIR_PORTS_LIST
         HLDCOU = " /countries=" & "countries_regions.csv"
-        hld211 = " /Statsdir=""" & STATS_DIR & """"
+        HldStats = " /Statsdir=""" & STATS_DIR & """"
         HldAutoScehd = " /Autoschedule=" & AUTO_SCHED
-        HldMove = HldAirP & HldAc & HLDCOU & HldSched & HldLogs & hld211 & HldAutoScehd & HldOutPut
+        HldMove = HldAirP & HldAc & HLDCOU & HldSched & HldLogs & HldStats & HldAutoScehd & HldOutPut
         Application.DoEvents()
         Dim Cmd As String = FSX_TRAFFIC_FOLDER & "\TrafficDatabaseBuilder" & HldMove
         Try

@@ -414,43 +414,42 @@ j:
             Exit Sub
         End If
         Application.DoEvents()
-        Dim PAC As String : PAC = ModAiSort.FSX_SCEDS_FILE_NAME
-        ' D is the position of the first "." in the schedule name, and A is everything before it.
-        ' For example, "Scheds_Europe.txt" gives D = 14 and A = "Scheds_Europe". A name without a
-        ' dot is taken whole.
-        Dim D As VariantType : D = InStr(PAC, ".")
-        If D = 0 Then D = Len(PAC) + 1
-        Dim A As String : A = Mid(PAC, 1, D - 1)
+        ' DotPos is the position of the first "." in the schedule name, and BaseName is everything
+        ' before it. For example, "Scheds_Europe.txt" gives DotPos = 14 and BaseName =
+        ' "Scheds_Europe". A name without a dot is taken whole.
+        Dim DotPos As Integer : DotPos = InStr(ModAiSort.FSX_SCEDS_FILE_NAME, ".")
+        If DotPos = 0 Then DotPos = Len(ModAiSort.FSX_SCEDS_FILE_NAME) + 1
+        Dim BaseName As String : BaseName = Mid(ModAiSort.FSX_SCEDS_FILE_NAME, 1, DotPos - 1)
         ' The aircraft-type, airport and country arguments are bare file names, so they are meant
         ' to be found in the working directory set here.
         ChDir(ModAiSort.FSX_TRAFFIC_FOLDER)
-        ModAiSort.STATS_DIR = ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "Stats_" & A
-        Dim RR As String : RR = " /Output=" & A & ".Bgl"
-        ModAiSort.BGL_SCEDS_FILE_NAME = A & ".Bgl"
+        ModAiSort.STATS_DIR = ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "Stats_" & BaseName
+        Dim OutputSwitch As String : OutputSwitch = " /Output=" & BaseName & ".Bgl"
+        ModAiSort.BGL_SCEDS_FILE_NAME = BaseName & ".Bgl"
         ' The folder may hold spaces, so the paths in it are quoted.
-        Dim ABC As String : ABC = " /Log=""" & ModAiSort.STATS_DIR & "\TDBB.Log"""
-        Dim DFF As String : DFF = " /Schedules="
+        Dim LogSwitch As String : LogSwitch = " /Log=""" & ModAiSort.STATS_DIR & "\TDBB.Log"""
+        Dim SchedulesSwitch As String : SchedulesSwitch = " /Schedules="
 
-        Dim ECF As String : ECF = " /AircraftTypes=" & ModAiSort.FSX_AIRPLANES_FILE_NAME
-        Dim AIR As String : AIR = " /Airports=" & "AutoAps.txt"
-        Dim CB As String : CB = " /countries=" & "countries_regions.csv"
-        Dim wee As String : wee = " /Statsdir=""" & ModAiSort.STATS_DIR & """"
-        Dim CCC As String : CCC = " /Autoschedule=yes"
-        Dim Xd As String : Xd = AIR & ECF & CB & ABC & wee & CCC & RR
-        Dim NNZ As String
+        Dim AircraftSwitch As String : AircraftSwitch = " /AircraftTypes=" & ModAiSort.FSX_AIRPLANES_FILE_NAME
+        Dim AirportsSwitch As String : AirportsSwitch = " /Airports=" & "AutoAps.txt"
+        Dim CountriesSwitch As String : CountriesSwitch = " /countries=" & "countries_regions.csv"
+        Dim StatsSwitch As String : StatsSwitch = " /Statsdir=""" & ModAiSort.STATS_DIR & """"
+        Dim AutoScheduleSwitch As String : AutoScheduleSwitch = " /Autoschedule=yes"
+        Dim Switches As String : Switches = AirportsSwitch & AircraftSwitch & CountriesSwitch & LogSwitch & StatsSwitch & AutoScheduleSwitch & OutputSwitch
+        Dim Cmd As String
         Application.DoEvents()
-        ' With A = "Scheds_Europe", the command is the builder in the traffic folder followed by "
+        ' With BaseName = "Scheds_Europe", the command is the builder in the traffic folder followed by "
         ' /Airports=AutoAps.txt /AircraftTypes=AcTyps_Europe.txt /countries=countries_regions.csv
         ' /Log="<folder>\Stats_Scheds_Europe\TDBB.Log" /Statsdir="<folder>\Stats_Scheds_Europe"
         ' /Autoschedule=yes /Output=Scheds_Europe.Bgl".
-        NNZ = ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "TrafficDatabaseBuilder" & Xd
+        Cmd = ModAiSort.FSX_TRAFFIC_FOLDER & "\" & "TrafficDatabaseBuilder" & Switches
         Try
             ' MkDir throws if the folder exists, and ignoring that lets a schedule name be rebuilt
             ' into its existing stats folder.
             MkDir(ModAiSort.STATS_DIR)
         Catch
         End Try
-        ExecCmd(NNZ)
+        ExecCmd(Cmd)
         Application.DoEvents()
         FileClose()
         Application.DoEvents()
