@@ -277,8 +277,8 @@ Partial Public Class FrmCreateAircraftTxt
         Dim New_Perf As String
         Dim Ptr As Integer
         Dim Performance(40) As String
-        Dim Maxrng As Boolean
-        Dim M_Alt As Boolean
+        Dim CeilingFound As Boolean
+        Dim RangeFound As Boolean
         Dim Key As String
 
         ButSaveToCfg.Enabled = False
@@ -297,8 +297,8 @@ Partial Public Class FrmCreateAircraftTxt
         If NUpDnMaxAlt.Value < 20 Then
             NUpDnMaxAlt.Value = 20
         End If
-        Maxrng = False
-        M_Alt = False
+        CeilingFound = False
+        RangeFound = False
 
         ' The performance value is a "\"-separated list in which a label entry ("n...") is
         ' followed by its value entry ("t..."). Only the values after Service Ceiling and Maximum
@@ -308,20 +308,19 @@ Partial Public Class FrmCreateAircraftTxt
         Dim NCtr, Sptr, Lcntr As Integer
         Lcntr = Performance.Count - 1
         For NCtr = 0 To Lcntr
-            ' Maxrng records that a ceiling entry was found and M_Alt that a range entry was
-            ' found. Any missing one is appended below.
+            ' A ceiling or range entry that is not found is appended below.
             If InStr(Performance(NCtr), "Service Ceiling") <> 0 Then
                 ' The control holds hundreds of feet, so 350 is written as "t35000 ft".
                 Performance(NCtr + 1) = "t" & Trim(Str(NUpDnMaxAlt.Value * 100)) & " ft"
-                Maxrng = True
+                CeilingFound = True
             End If
             If InStr(Performance(NCtr), "Maximum Range") <> 0 Then
                 Performance(NCtr + 1) = "t" & Trim(Str(NupDnMaxRange.Value))
-                M_Alt = True
+                RangeFound = True
             End If
         Next
         Ptr = Performance.Count - 1
-        If Maxrng = False Then
+        If CeilingFound = False Then
             ' Split on a string ending in "\" leaves an empty last slot, and the new label
             ' overwrites it. For example, "a\b\" gives {"a","b",""}, so index 2 receives "nService
             ' Ceiling". Without that empty slot the label goes after the last entry.
@@ -332,7 +331,7 @@ Partial Public Class FrmCreateAircraftTxt
             Performance(Ptr) = "t" & Trim(Str(NUpDnMaxAlt.Value * 100)) & "ft"
         End If
         ' Add Maximum Range
-        If M_Alt = False Then
+        If RangeFound = False Then
             Ptr = Ptr + 1
             ReDim Preserve Performance(Ptr + 1)
             Performance(Ptr) = "nMaximum Range"
@@ -455,22 +454,22 @@ Partial Public Class FrmCreateAircraftTxt
         Dim Cntr As Integer
         Dim Acc As Integer
         Dim Heavy As Boolean
-        Dim Range As String
+        Dim Ceiling As String
         Dim Ifr As String
-        Dim RwLen As String
+        Dim DefaultRange As String
         Dim MinRwLen As String
-        Dim Crahft As String
+        Dim Category As String
         Dim ParkTyp As String
-        Dim RunWayTyp As String
+        Dim EngineType As String
         Dim Altitude As String
         Dim Cruise As String
         Dim MxRnge As String
-        Dim LndngSpot As Integer
+        Dim ParkRadius As Integer
         Dim RwTyp As String
-        Dim CrType As String
+        Dim DefaultCeiling As String
         Dim rw As Boolean
         Dim flg As Boolean
-        Dim Rving As Single
+        Dim WingSpan As Single
         Dim Dirs As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
 
         Ptr = -1
@@ -535,8 +534,8 @@ Partial Public Class FrmCreateAircraftTxt
                 If ReportFileStatus(CONFIG_FILE) = "yes" Then
                     Try
 
-                        Crahft = Config.ReadStringKey("General", "category", "None")
-                        STRI(16) = Crahft
+                        Category = Config.ReadStringKey("General", "category", "None")
+                        STRI(16) = Category
 
                         Ptr = -1
                         Key = Config.ReadStringKey("Reference Speeds", "cruise_speed", "")
@@ -549,7 +548,7 @@ Partial Public Class FrmCreateAircraftTxt
                         Else
 
                             Speed = Val(RemoveComments(Key))
-                            RunWayTyp = Trim(Str(Speed))
+                            EngineType = Trim(Str(Speed))
                             Key = Config.ReadStringKey("General", "performance", "")
                             Dim LineDelim As Integer()
                             Dim Ctr2 As Integer
@@ -558,7 +557,7 @@ Partial Public Class FrmCreateAircraftTxt
                             Tmp = Split(Key, "\")
                             MilSentry = 0
                             Ifr = ""
-                            Range = ""
+                            Ceiling = ""
                             Lstr = ""
                             MxRnge = ""
                             LContent = ""
@@ -584,7 +583,7 @@ Partial Public Class FrmCreateAircraftTxt
                                     For Ctr2 = 1 To Len(Rstr)
                                         Lstr = Mid(Rstr, Ctr2, 1)
                                         If Lstr = "f" Then Exit For
-                                        If IsNumeric(Lstr) Then Range = Range & Lstr
+                                        If IsNumeric(Lstr) Then Ceiling = Ceiling & Lstr
 
                                     Next
                                 End If
@@ -613,69 +612,69 @@ Partial Public Class FrmCreateAircraftTxt
                             ' lies between 2000 and 70000 ft. For example, 37000 becomes " 370"
                             ' (Str adds a leading space). Anything else falls back to the engine
                             ' default below.
-                            If Val(Range) > 70000 Or Val(Range) < 2000 Then Range = "" Else Range = Str(Int(Val(Range) / 100))
+                            If Val(Ceiling) > 70000 Or Val(Ceiling) < 2000 Then Ceiling = "" Else Ceiling = Str(Int(Val(Ceiling) / 100))
 
-                            ' CrType and RwLen stand in for the ceiling and maximum range only
-                            ' when none was read. MinRwLen is always taken from here, and so is
-                            ' RwTyp unless the variant names its own runway types.
-                            Select Case RunWayTyp
+                            ' DefaultCeiling and DefaultRange stand in for the ceiling and maximum
+                            ' range only when none was read. MinRwLen is always taken from here,
+                            ' and so is RwTyp unless the variant names its own runway types.
+                            Select Case EngineType
                                 Case 0
-                                    CrType = "180"
+                                    DefaultCeiling = "180"
                                     MinRwLen = "500"
                                     RwTyp = "SOFT|HARD"
-                                    RwLen = "800"
-                                    LndngSpot = "10"
+                                    DefaultRange = "800"
+                                    ParkRadius = "10"
 
                                 Case 1
-                                    CrType = "400"
+                                    DefaultCeiling = "400"
                                     MinRwLen = "4500"
                                     RwTyp = "HARD"
-                                    RwLen = "4000"
-                                    LndngSpot = "10"
+                                    DefaultRange = "4000"
+                                    ParkRadius = "10"
                                 Case 2
-                                    CrType = "180"
+                                    DefaultCeiling = "180"
                                     MinRwLen = "500"
                                     RwTyp = "SOFT|HARD"
-                                    RwLen = "100"
-                                    LndngSpot = "10"
+                                    DefaultRange = "100"
+                                    ParkRadius = "10"
                                 Case 3
-                                    CrType = "200"
+                                    DefaultCeiling = "200"
                                     MinRwLen = "10"
                                     RwTyp = "SOFT|HARD"
-                                    RwLen = "250"
-                                    LndngSpot = "10"
+                                    DefaultRange = "250"
+                                    ParkRadius = "10"
                                 Case 5
-                                    CrType = "350"
+                                    DefaultCeiling = "350"
                                     MinRwLen = "1500"
                                     RwTyp = "HARD|SOFT"
-                                    RwLen = "2000"
-                                    LndngSpot = "10"
+                                    DefaultRange = "2000"
+                                    ParkRadius = "10"
                                 Case Else
-                                    CrType = "1000"
+                                    DefaultCeiling = "1000"
                                     RwTyp = "HARD"
                                     MinRwLen = "10"
-                                    RwLen = "500"
-                                    LndngSpot = "10"
+                                    DefaultRange = "500"
+                                    ParkRadius = "10"
 
 
                             End Select
-                            If Range = "" Then Range = CrType
-                            If MxRnge = "" Then MxRnge = RwLen
+                            If Ceiling = "" Then Ceiling = DefaultCeiling
+                            If MxRnge = "" Then MxRnge = DefaultRange
                             Key = Config.ReadStringKey("airplane_geometry", "wing_span", "")
 
                             If Key <> "" Then
                                 Key = Trim(RemoveComments(Key))
-                                Rving = Val(Key)
+                                WingSpan = Val(Key)
                                 ' Parking radius in metres is half the wing span in feet: 117 ft /
                                 ' 3.28 / 2 = 17.8, truncated to 17. Below 5 becomes 5, and 24 or
                                 ' 25 becomes 26. NupDnRadius_ValueChanged_1 repeats this rule and
                                 ' must stay in step.
-                                LndngSpot = Int(Rving / 3.28 / 2)
-                                If LndngSpot < 5 Then LndngSpot = 5
-                                If LndngSpot = 24 Or LndngSpot = 25 Then LndngSpot = 26
+                                ParkRadius = Int(WingSpan / 3.28 / 2)
+                                If ParkRadius < 5 Then ParkRadius = 5
+                                If ParkRadius = 24 Or ParkRadius = 25 Then ParkRadius = 26
                             Else
-                                LndngSpot = "0"
-                                Rving = 0
+                                ParkRadius = "0"
+                                WingSpan = 0
                             End If
 
 
@@ -690,7 +689,7 @@ Partial Public Class FrmCreateAircraftTxt
                                 Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "atc_heavy", "")
                                 If RemoveComments(Key) = "1" Then Heavy = True
                                 If Heavy Then
-                                    RwLen = "8000"
+                                    DefaultRange = "8000"
                                     MinRwLen = "8000"
                                 End If
                                 Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "ui_type", "")
@@ -705,10 +704,10 @@ Partial Public Class FrmCreateAircraftTxt
 
                                 STRI(3) = Cruise
                                 STRI(4) = Altitude
-                                STRI(5) = Trim(Str(RunWayTyp))
-                                STRI(6) = Trim(Range)
+                                STRI(5) = Trim(Str(EngineType))
+                                STRI(6) = Trim(Ceiling)
                                 STRI(7) = MinRwLen
-                                STRI(9) = Trim(Str(LndngSpot))
+                                STRI(9) = Trim(Str(ParkRadius))
                                 ' Defaults for new rows are IFR 50, Auto yes, T&G no and minRange
                                 ' 10. Column 19 keeps the fltsim index used when writing back.
                                 STRI(11) = "50"
@@ -720,7 +719,7 @@ Partial Public Class FrmCreateAircraftTxt
                                 STRI(19) = Trim(Str(Ptr))
                                 Key = Config.ReadStringKey("fltsim." & Trim(Str(Ptr)), "atc_parking_codes", "")
                                 STRI(20) = ChangeParkDelim(Key, False)
-                                STRI(21) = Str(Trim(Rving))
+                                STRI(21) = Str(Trim(WingSpan))
                                 I = New ListViewItem(STRI)
                                 LstAircraft.Items.Add(I)
                                 If G_CANCEL = True Then
