@@ -355,18 +355,18 @@ Partial Public Class FrmAiSort
 
         Try
             TT_PLANS_FILE_NAME = FlDlg1.SafeFileName  'contains no cascade lines
-            Dim Peepee As String = FlDlg1.FileName 'includes cascade
+            Dim FileText As String = FlDlg1.FileName 'includes cascade
             FlDlg1.Dispose()
-            Dim i As Integer = Len(Peepee)
+            Dim i As Integer = Len(FileText)
             ' This strips the file name and its backslash from the full path.
             ' "C:\TT\FlightPlans_X.txt" (23 chars) minus "FlightPlans_X.txt" (17) minus 1 leaves
             ' "C:\TT".
-            TT_PATH = Mid(Peepee, 1, i - Len(TT_PLANS_FILE_NAME) - 1)
+            TT_PATH = Mid(FileText, 1, i - Len(TT_PLANS_FILE_NAME) - 1)
             SaveRegSettings("AiSort", "Folders", "TtoolsFolder", TT_PATH)
             ' Mid from 12 drops the 11-character "FlightPlans", so "FlightPlans_X.txt" looks for
             ' "Aircraft_X.txt".
-            Peepee = Mid(TT_PLANS_FILE_NAME, 12)
-            TT_AIRCRAFT_FILE_NAME = "Aircraft" & Peepee
+            FileText = Mid(TT_PLANS_FILE_NAME, 12)
+            TT_AIRCRAFT_FILE_NAME = "Aircraft" & FileText
 
         Catch
 
@@ -527,43 +527,43 @@ Partial Public Class FrmAiSort
 
         Try
             ' If several legs are selected, the boxes end up holding the last one.
-            For Each Varibl As ListViewItem In LstLegs.SelectedItems
-                CURRENT_LEG = Varibl.Index    ' varibl.subitems(0).text   ' = 0 on deselect
+            For Each LegItem As ListViewItem In LstLegs.SelectedItems
+                CURRENT_LEG = LegItem.Index    ' LegItem.subitems(0).text   ' = 0 on deselect
 
                 'populate edit boxes
                 ' departure time in lstlegs will contain the day of the week if one week
                 ' optional day - time entered in text. 2 spaces are not reqired
 
-                Dim nookie As String = Trim(Varibl.SubItems(0).Text)
+                Dim LegTime As String = Trim(LegItem.SubItems(0).Text)
                 ' The departure cell holds "day/time" for weekly plans and just the time
                 ' otherwise.
-                i = InStr(nookie, "/", CompareMethod.Text)
+                i = InStr(LegTime, "/", CompareMethod.Text)
                 If i > 0 Then
-                    CmbEditDay.Text = Trim(Mid(nookie, 1, i - 1))  '2 carachters
-                    DTPDeparture.Text = Trim(Mid(nookie, i + 1))
+                    CmbEditDay.Text = Trim(Mid(LegTime, 1, i - 1))  '2 carachters
+                    DTPDeparture.Text = Trim(Mid(LegTime, i + 1))
                 Else
-                    DTPDeparture.Text = Varibl.SubItems(0).Text
+                    DTPDeparture.Text = LegItem.SubItems(0).Text
                 End If
 
-                CmbAcio.Text = Trim(Varibl.SubItems(4).Text) 'fsx airport Icao
+                CmbAcio.Text = Trim(LegItem.SubItems(4).Text) 'fsx airport Icao
                 ' The list shows the level in hundreds, so "350" becomes 35000. Val gives 0 for
                 ' non-numeric text. A value outside the control's range throws, is caught below,
                 ' and edit mode is not entered.
-                NupDnFltLevel.Value = Val(Varibl.SubItems(2).Text) * 100 'fsx Flight level
-                NupDnFltNum.Value = Val(Varibl.SubItems(3).Text) 'fsx Flight number
+                NupDnFltLevel.Value = Val(LegItem.SubItems(2).Text) * 100 'fsx Flight level
+                NupDnFltNum.Value = Val(LegItem.SubItems(3).Text) 'fsx Flight number
 
                 'will contain time and weekday if allowtimeafterlastday = True
-                nookie = Trim(Varibl.SubItems(6).Text)
+                LegTime = Trim(LegItem.SubItems(6).Text)
                 ' A non-empty touch-and-go cell turns the option on. An empty one resets it to
                 ' 00:00 and off.
-                If nookie > "" Then
+                If LegTime > "" Then
                     ChChkAllowTnG.Checked = True
-                    i = InStr(nookie, "/", CompareMethod.Text)
+                    i = InStr(LegTime, "/", CompareMethod.Text)
                     If i > 0 Then
-                        CmbTnGDay.Text = Trim(Mid(nookie, 1, i - 1))  '2 carachters
-                        DTPTnG.Text = Trim(Mid(nookie, i + 1))  '5 carachters
+                        CmbTnGDay.Text = Trim(Mid(LegTime, 1, i - 1))  '2 carachters
+                        DTPTnG.Text = Trim(Mid(LegTime, i + 1))  '5 carachters
                     Else
-                        DTPTnG.Text = Varibl.SubItems(6).Text
+                        DTPTnG.Text = LegItem.SubItems(6).Text
                     End If
                 Else
                     CmbTnGDay.SelectedIndex = -1

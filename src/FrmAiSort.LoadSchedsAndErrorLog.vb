@@ -350,7 +350,7 @@ Skip:
         Dim DUM_A As String
         Dim DUM_B As String
         Dim Found_It As Boolean
-        Dim Repament As String
+        Dim AircraftTitle As String
         Dim PARK_TYPE As String
         Dim n As String
         Dim UseLargePlane As Boolean
@@ -455,7 +455,7 @@ Skip:
             DUM_B = "" : c = ""
 
             DUM_A = "" : k = "" : l = ""
-            PARK_TYPE = "" : Repament = ""
+            PARK_TYPE = "" : AircraftTitle = ""
             n = ""
 
             e1 = "" : A = ""
@@ -483,14 +483,14 @@ Skip:
 
             j = InStr(CurFilter, "for")
             ' Everything after the first "for " is the aircraft title passed on for lookup.
-            Repament = Mid(CurFilter, j + 4)
+            AircraftTitle = Mid(CurFilter, j + 4)
 
-            FindACIO_AirCraft_Details(Repament, TmpAirportCode)
+            FindACIO_AirCraft_Details(AircraftTitle, TmpAirportCode)
 
             ' AC_PARKINGTYPE is cleared at the top of each pass, so it is empty here when the
             ' lookup set no parking type.
             If AC_PARKINGTYPE = "" Then
-                n = " (There are no parking_Types alotted in " & Repament & " CFG file ?)"
+                n = " (There are no parking_Types alotted in " & AircraftTitle & " CFG file ?)"
                 GoTo SKIP_PARSE
             End If
 
@@ -607,7 +607,7 @@ Skip:
 
             End Try
 
-            n = n & " :" & Repament
+            n = n & " :" & AircraftTitle
 
 
 SKIP_PARSE:
