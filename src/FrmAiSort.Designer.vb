@@ -64,7 +64,7 @@ Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
 Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
 Me.CmbAcio = New System.Windows.Forms.ComboBox()
 Me.ContextMenuStrip4 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-Me.ConmEditThisAircraftName = New System.Windows.Forms.ToolStripMenuItem()
+Me.ConMEditThisAirportName = New System.Windows.Forms.ToolStripMenuItem()
 Me.CmbEditDay = New System.Windows.Forms.ComboBox()
 Me.DTPDeparture = New System.Windows.Forms.DateTimePicker()
 Me.CmbAirportName = New System.Windows.Forms.ComboBox()
@@ -387,14 +387,14 @@ Me.CmbAcio.Size = New System.Drawing.Size(61, 21)
 Me.CmbAcio.Sorted = True
 Me.CmbAcio.TabIndex = 15
 'ContextMenuStrip4
-Me.ContextMenuStrip4.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConmEditThisAircraftName})
+Me.ContextMenuStrip4.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConMEditThisAirportName})
 Me.ContextMenuStrip4.Name = "ContextMenuStrip4"
 Me.ContextMenuStrip4.Size = New System.Drawing.Size(219, 26)
-'ConmEditThisAircraftName
-Me.ConmEditThisAircraftName.Name = "ConmEditThisAircraftName"
-Me.ConmEditThisAircraftName.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.E), System.Windows.Forms.Keys)
-Me.ConmEditThisAircraftName.Size = New System.Drawing.Size(218, 22)
-Me.ConmEditThisAircraftName.Text = "Edit This Airport Name"
+'ConMEditThisAirportName
+Me.ConMEditThisAirportName.Name = "ConMEditThisAirportName"
+Me.ConMEditThisAirportName.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.E), System.Windows.Forms.Keys)
+Me.ConMEditThisAirportName.Size = New System.Drawing.Size(218, 22)
+Me.ConMEditThisAirportName.Text = "Edit This Airport Name"
 'CmbEditDay
 Me.CmbEditDay.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
 Me.CmbEditDay.Enabled = False

@@ -189,7 +189,7 @@ Partial Public Class FrmAiSort
                 EnableMenus()
 
             Case "EditApNames"
-                ConmEditThisAircraftName.Enabled = False
+                ConMEditThisAirportName.Enabled = False
                 CmbAcio.Enabled = False
 
                 LblNote.ForeColor = Color.Green
@@ -428,7 +428,7 @@ Partial Public Class FrmAiSort
                 ButOk.Enabled = False
                 Exit Sub
 
-            Case "EditApNames" : EDIT_MODE = "new" : EnableEditBoxs(False) : EnableMenus() : ConmEditThisAircraftName.Enabled = False : Exit Sub
+            Case "EditApNames" : EDIT_MODE = "new" : EnableEditBoxs(False) : EnableMenus() : ConMEditThisAirportName.Enabled = False : Exit Sub
         End Select
 
         ' The first Cancel during a sort only pauses it by raising G_CANCEL. A second Cancel finds

@@ -123,13 +123,13 @@ Partial Public Class FrmAiSort
 
     Private Sub MnuEditAirportNames_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuEditAirportNames.Click
         CmbAcio.Enabled = True
-        ConmEditThisAircraftName.Enabled = True
+        ConMEditThisAirportName.Enabled = True
         EDIT_MODE = "EditApNames"
         EnableMenus()
         CmbAcio.Focus()
     End Sub
 
-    Private Sub ConmEditThisAircraftName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConmEditThisAircraftName.Click
+    Private Sub ConMEditThisAirportName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConMEditThisAirportName.Click
         Dim NewName As String = InputBox("Please Type in the New Name For This Airport", "", CStr(CmbAirportName.SelectedItem))
         ButOk.Enabled = True
         ' Clearing the selection first makes the new name replace it rather than be inserted.

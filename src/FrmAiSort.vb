@@ -124,7 +124,7 @@ Partial Public Class FrmAiSort
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents MnuEditAirportNames As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ContextMenuStrip4 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ConmEditThisAircraftName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConMEditThisAirportName As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -15,7 +15,7 @@ Public Class FrmFindFolders
     Dim ApNAMES() As String
     ' Runs once the dialog is on screen: a modal dialog is not shown until Load returns, so the
     ' wait below would keep it hidden.
-    Private Sub FrmFindFolders_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FrmFindFolders_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         CARRY_ON = False
         ButOk.Enabled = False
@@ -130,7 +130,7 @@ Public Class FrmFindFolders
         Me.Close()
     End Sub
 
-    ' Closing the window in any other way also ends the wait in FrmFindFolders_Load.
+    ' Closing the window in any other way also ends the wait in FrmFindFolders_Shown.
     Private Sub FrmFindFolders_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         CARRY_ON = True
     End Sub

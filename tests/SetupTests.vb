@@ -204,7 +204,7 @@ Public Class SetupTests
                 S.Form.CmbAcio.Text = "KBOI"
                 Assert.Equal("Boise Air Terminal", S.Form.CmbAirportName.Text)
                 S.Dialogs.Answer("Boise Airport")
-                S.Form.ConmEditThisAircraftName.PerformClick()
+                S.Form.ConMEditThisAirportName.PerformClick()
                 S.Form.ButOk.PerformClick()
                 ' Only KBOI's name changes; every airport keeps its own name.
                 Dim Renamed As String() = {"CYVR,Vancouver Intl", "KBOI,Boise Airport", "KGEG,Spokane Intl", "KPDX,Portland Intl", "KSEA,Seattle-Tacoma Intl"}
@@ -221,7 +221,7 @@ Public Class SetupTests
                 Session.CallPrivate(S.Form, "CmbAcio_GotFocus", Nothing, EventArgs.Empty)
                 S.Form.CmbAcio.Text = "KGEG"
                 S.Dialogs.Answer("Spokane")
-                S.Form.ConmEditThisAircraftName.PerformClick()
+                S.Form.ConMEditThisAirportName.PerformClick()
                 S.Form.ButOk.PerformClick()
                 Assert.Equal(3, S.Dialogs.Seen.Count)
                 AssertRestarted()
