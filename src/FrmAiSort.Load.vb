@@ -119,12 +119,11 @@ Partial Public Class FrmAiSort
     End Sub
     Private Sub FillCmdScedAircraft()
         CmbScedAircraft.Items.Clear()
-        Dim FINDI As Long = 0
         Dim K As Long
         Dim TITL As String
         ' The loop runs from 0 to NUM_AIRCRAFT inclusive, so NUM_AIRCRAFT is the last index, not
         ' the count.
-        For K = FINDI To NUM_AIRCRAFT
+        For K = 0 To NUM_AIRCRAFT
             Call Prog1(NUM_AIRCRAFT, K)
             TITL = FindAirline(AIRCRAFT(K).TITLE)
             ' The airline text is appended straight after the title with no separator.

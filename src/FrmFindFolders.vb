@@ -19,13 +19,10 @@ Public Class FrmFindFolders
 
         CARRY_ON = False
         ButOk.Enabled = False
-        Dim position_form_to_center_of_parent As Integer
 
         ' The Double result rounds to Integer, e.g. 100 + 800/2 - 721/2 = 139.5, stored as 140.
-        position_form_to_center_of_parent = FrmAiSort.Left + (FrmAiSort.Width / 2) - (Width / 2)
-        Left = position_form_to_center_of_parent
-        position_form_to_center_of_parent = FrmAiSort.Top + (FrmAiSort.Height / 2) - (Height / 2)
-        Top = position_form_to_center_of_parent
+        Left = FrmAiSort.Left + (FrmAiSort.Width / 2) - (Width / 2)
+        Top = FrmAiSort.Top + (FrmAiSort.Height / 2) - (Height / 2)
 
         ' The form is shown before the text boxes are filled so their TextChanged checks run
         ' against a visible form while this loop keeps the handler busy.
