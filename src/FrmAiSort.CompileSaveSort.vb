@@ -150,7 +150,7 @@ Way:
         Dim HldLogs As String
         Dim HldOutPut As String
         Dim HldAutoScehd As String
-        Dim HldMove As String
+        Dim HldSwitches As String
         ' The builder switches name files without a folder, so the current directory is set to the
         ' traffic folder first.
         ChDir(FSX_TRAFFIC_FOLDER)
@@ -165,9 +165,9 @@ Way:
         HLDCOU = " /countries=" & "countries_regions.csv"
         HldStats = " /Statsdir=""" & STATS_DIR & """"
         HldAutoScehd = " /Autoschedule=" & AUTO_SCHED
-        HldMove = HldAirP & HldAc & HLDCOU & HldSched & HldLogs & HldStats & HldAutoScehd & HldOutPut
+        HldSwitches = HldAirP & HldAc & HLDCOU & HldSched & HldLogs & HldStats & HldAutoScehd & HldOutPut
         Application.DoEvents()
-        Dim Cmd As String = FSX_TRAFFIC_FOLDER & "\TrafficDatabaseBuilder" & HldMove
+        Dim Cmd As String = FSX_TRAFFIC_FOLDER & "\TrafficDatabaseBuilder" & HldSwitches
         Try
             ' MkDir fails when the folder already exists, so a rerun reuses it.
             MkDir(STATS_DIR)

@@ -345,7 +345,7 @@ Partial Public Class FrmAiSort
     End Sub
 
     Private Sub ButCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButCancel.Click
-        Dim Answer As Integer : Dim junk As Integer
+        Dim Answer As Integer : Dim AircraftIndex As Integer
         Select Case EDIT_MODE
             Case "AddNew", "ScedEdit"
                 ContextMenuStrip1.Enabled = True
@@ -380,9 +380,9 @@ Partial Public Class FrmAiSort
 
                 ' Same -1 and back trick: SelectedIndexChanged fires again for the unchanged
                 ' aircraft.
-                junk = CmbScedAircraft.SelectedIndex
+                AircraftIndex = CmbScedAircraft.SelectedIndex
                 CmbScedAircraft.SelectedIndex = -1
-                CmbScedAircraft.SelectedIndex = junk
+                CmbScedAircraft.SelectedIndex = AircraftIndex
 
                 ConMPasteTailNum.Enabled = False
                 ConMCutTailNum.Enabled = True

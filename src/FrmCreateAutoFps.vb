@@ -165,13 +165,13 @@ l1:     Next i
         Dim NN1() As String ' To Store Airport Icao
         Dim si As ListView.CheckedListViewItemCollection ' Stores the checked aircraft
         Dim ti, ValI As System.Windows.Forms.TreeNode  ' stores the checked Aerports
-        Dim NumAirPorts As Long = -1 ' To Hold the number of Airports
+        Dim NumChosenAircraft As Long = -1 ' To Hold the number of chosen aircraft
         Dim CheckedChildren As Integer ' Toi hold teh number of checked nodes
         Dim w As DialogResult ' The result of the saveas dialog
         Dim LvwItem As ListViewItem ' To reference the checked items in the arcraft ListView
         Dim SU As String ' Variable for holdung the name of the saved txt containing the auto generated flightplans
         ReDim NN1(1)
-        NumAirPorts = -1
+        NumChosenAircraft = -1
         ButCreatePlans.Enabled = False
         ButSelectAllAirports.Enabled = False
         ButSelectAllPlanes.Enabled = False
@@ -220,16 +220,15 @@ l1:     Next i
         Label1.Text = "Collecting Aircraft "
         Application.DoEvents()
         For Each LvwItem In si 'Loop through the checked Listview Items
-            NumAirPorts = NumAirPorts + 1
+            NumChosenAircraft = NumChosenAircraft + 1
             'Put chosen aircraft into An Array
-            ReDim Preserve autoAircraft(NumAirPorts)
+            ReDim Preserve autoAircraft(NumChosenAircraft)
             ' SubItems(2) is the Title column, which holds field 0 of AiSortAc.dat;
-            ' CreateAutoAircraftTxt matches against that same field. NumAirPorts serves here only
-            ' as the aircraft index.
-            autoAircraft(NumAirPorts) = LvwItem.SubItems(2).Text 'Write the chosen aircraft name to an array
+            ' CreateAutoAircraftTxt matches against that same field.
+            autoAircraft(NumChosenAircraft) = LvwItem.SubItems(2).Text 'Write the chosen aircraft name to an array
         Next
         'Multi select Passes complete
-        NumAutoAircraft = NumAirPorts 'Store the total number of chosen planes
+        NumAutoAircraft = NumChosenAircraft 'Store the total number of chosen planes
         Label1.Text = "Collecting AirPorts "
         Application.DoEvents()
         NumAutoAirports = -1

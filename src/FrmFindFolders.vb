@@ -188,7 +188,7 @@ Public Class FrmFindFolders
     End Sub
 
     Private Sub ButFoldersOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButFoldersOk.Click
-        Dim fre As Integer
+        Dim Answer As Integer
         Dim askcopy As Boolean = False
 
         ' Locking the boxes keeps the saved paths equal to the ones just checked and copied to.
@@ -224,14 +224,14 @@ Public Class FrmFindFolders
             End Try
         End If
         If ReportFileStatus(HOME_DIR & "\AiSortAc.dat") = "no" Then
-            fre = MsgBox("AIsortAc.dat is not in the Aisort Folder" & vbCr & " Do you want to Create it now", MsgBoxStyle.YesNo, Nothing)
-            If fre = vbYes Then
+            Answer = MsgBox("AIsortAc.dat is not in the Aisort Folder" & vbCr & " Do you want to Create it now", MsgBoxStyle.YesNo, Nothing)
+            If Answer = vbYes Then
                 FrmCreateAircraftTxt.ShowDialog()
             End If
         End If
         'Carry out a test for AirportList.txt
         If ReportFileStatus(FSX_TRAFFIC_FOLDER & "\AirportList.txt") = "no" Then
-            fre = MsgBox("AirportList.txt is not present in the Working Folder " & vbCr & "Please run Flight Simulator and use the menu [Tools\Traffic Toolbox\Dump Airports List] and create a file called (AirportList.txt) in " & FSX_TRAFFIC_FOLDER & " Then restart Aisort.")
+            Answer = MsgBox("AirportList.txt is not present in the Working Folder " & vbCr & "Please run Flight Simulator and use the menu [Tools\Traffic Toolbox\Dump Airports List] and create a file called (AirportList.txt) in " & FSX_TRAFFIC_FOLDER & " Then restart Aisort.")
         Else
             Cursor = Cursors.WaitCursor
             ButFoldersOk.Enabled = False
